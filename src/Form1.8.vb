@@ -1,0 +1,660 @@
+Imports System.Data.OleDb
+Imports System.Runtime.InteropServices
+
+Partial Public Class Form1
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' This rebuilds the wpos grid. It loads the position weights, picks the scale maxima for the
+    ''' chosen display mode, and rates every player on the newest roster for each of 20 positions.
+    ''' Then it adds the planPos and planMode combos, restores the column widths, and freezes the
+    ''' player columns. Any exception is reported through status, and the grid is left hidden.
+    ''' </summary>
+    Private Sub loadweightedpositions()
+        Try
+            bp("weighted positions")
+            ' The grid stays hidden while it is rebuilt. If any step below fails, it stays hidden,
+            ' because the Catch does not show it again.
+            wpos.Visible = False
+            Try
+                Dim intcol As Integer = 0
+                ' Columns are unfrozen before the grid is rebound and combo columns are removed
+                ' and inserted. They are frozen again near the end. Any error here is swallowed,
+                ' so the reload goes on.
+                For intcol = 1 To wpos.Columns.Count
+                    wpos.Columns(intcol).Frozen = False
+                Next
+            Catch ex As Exception
+            End Try
+            ' If no radio button is checked, absolute is the default. That default gets the fixed
+            ' scale below.
+            Dim dma As tools.displaymode = tools.displaymode.absolute
+            If radio_percentage_roster.Checked = True Then
+                dma = tools.displaymode.percentage_in_roster
+            ElseIf radio_percentage_absolute.Checked = True Then
+                dma = tools.displaymode.percentage_absolute
+            ElseIf radio_asstars.Checked = True Then
+                dma = tools.displaymode.stars
+            End If
+
+
+            'load weights first
+            'load all weights from DB
+            Dim weights(19) As positionskills
+            Dim weightfromDB As OleDbDataReader = New OleDbCommand("select * from weights order by pos_desc", db.DBCMD) With {
+                .CommandTimeout = 20
+            }.ExecuteReader(Data.CommandBehavior.Default)
+            Dim intcounter As Integer = 0
+
+            If weightfromDB.HasRows Then
+                While weightfromDB.Read
+
+
+                    weights(intcounter) = New positionskills
+
+                    ' ToString turns a DBNull into an empty string, and CInt on an empty string
+                    ' throws. A single null skill in any weights row therefore aborts the load.
+                    weights(intcounter).tpos = CInt(weightfromDB("sPOS").ToString)
+                    weights(intcounter).tvis = CInt(weightfromDB("svis").ToString)
+                    weights(intcounter).tint = CInt(weightfromDB("sint").ToString)
+                    weights(intcounter).tfoo = CInt(weightfromDB("sfoo").ToString)
+                    weights(intcounter).tcar = CInt(weightfromDB("scar").ToString)
+                    weights(intcounter).ttac = CInt(weightfromDB("stac").ToString)
+                    weights(intcounter).tblo = CInt(weightfromDB("sblo").ToString)
+                    weights(intcounter).tpas = CInt(weightfromDB("spas").ToString)
+                    weights(intcounter).tcat = CInt(weightfromDB("scat").ToString)
+                    weights(intcounter).tkic = CInt(weightfromDB("skic").ToString)
+                    weights(intcounter).tpun = CInt(weightfromDB("spun").ToString)
+                    weights(intcounter).tspe = CInt(weightfromDB("sspe").ToString)
+                    weights(intcounter).tstr = CInt(weightfromDB("sstr").ToString)
+                    weights(intcounter).tagi = CInt(weightfromDB("sagi").ToString)
+                    weights(intcounter).tsta = CInt(weightfromDB("ssta").ToString)
+                    weights(intcounter).ttc = CInt(weightfromDB("stc").ToString)
+
+                    'tc counts double
+                    weights(intcounter).ttc = weights(intcounter).ttc * 2
+
+
+                    weights(intcounter).skillname = weightfromDB("pos_desc").ToString
+                    weights(intcounter).skillshort = weightfromDB("pos_desc_s").ToString
+
+                    weights(intcounter).texp = CInt(weightfromDB("sexp").ToString)
+
+                    intcounter += 1
+                End While
+            End If
+            ' Each reader is closed before the next command runs on the same connection, which
+            ' allows only one open reader at a time.
+            weightfromDB.Close()
+            weightfromDB = Nothing
+            Dim hishighests As New positionskills
+
+
+            ' In roster mode, each skill is scaled against the highest value found in the roster
+            ' table.
+            If dma = tools.displaymode.percentage_in_roster Then
+
+                ' An aggregate with no GROUP BY always returns exactly one row, so the loop below
+                ' runs once. If the roster table is empty, every max is NULL, the first CInt
+                ' throws, and the load fails.
+                Dim highestfromDB As OleDbDataReader = New OleDbCommand("select " & _
+                                                                       "max(sk_POS) as mPos, " & _
+                                                                       "max(sk_Vis) as mVis, " & _
+                                                                       "max(sk_Int) as mInt, " & _
+                                                                       "max(sk_Foo) as mFoo, " & _
+                                                                       "max(sk_Car) as mCar, " & _
+                                                                       "max(sk_Tac) as mTac, " & _
+                                                                       "max(sk_Blo) as mBlo, " & _
+                                                                       "max(sk_Pas) as mPas, " & _
+                                                                       "max(sk_Cat) as mCat, " & _
+                                                                       "max(sk_Kic) as mKic, " & _
+                                                                       "max(sk_Pun) as mPun, " & _
+                                                                       "max(sk_Spe) as mSpe, " & _
+                                                                       "max(sk_Str) as mStr, " & _
+                                                                       "max(sk_Agi) as mAgi, " & _
+                                                                       "max(sk_Sta) as mSta, " & _
+                                                                       "max(sk_Exp) as mExp, " & _
+                                                                       "max(sk_Tc) as mTc " & _
+                                                                       " from roster", db.DBCMD) With {
+                .CommandTimeout = 20
+            }.ExecuteReader(Data.CommandBehavior.Default)
+
+                If highestfromDB.HasRows Then
+                    While highestfromDB.Read
+
+                        hishighests.tpos = CInt(highestfromDB("mPOS").ToString)
+                        hishighests.tvis = CInt(highestfromDB("mvis").ToString)
+                        hishighests.tint = CInt(highestfromDB("mint").ToString)
+                        hishighests.tfoo = CInt(highestfromDB("mfoo").ToString)
+                        hishighests.tcar = CInt(highestfromDB("mcar").ToString)
+                        hishighests.ttac = CInt(highestfromDB("mtac").ToString)
+                        hishighests.tblo = CInt(highestfromDB("mblo").ToString)
+                        hishighests.tpas = CInt(highestfromDB("mpas").ToString)
+                        hishighests.tcat = CInt(highestfromDB("mcat").ToString)
+                        hishighests.tkic = CInt(highestfromDB("mkic").ToString)
+                        hishighests.tpun = CInt(highestfromDB("mpun").ToString)
+                        hishighests.tspe = CInt(highestfromDB("mspe").ToString)
+                        hishighests.tstr = CInt(highestfromDB("mstr").ToString)
+                        hishighests.tagi = CInt(highestfromDB("magi").ToString)
+                        hishighests.tsta = CInt(highestfromDB("msta").ToString)
+                        hishighests.ttc = CInt(highestfromDB("mtc").ToString)
+
+
+                        'tc counts double
+                        hishighests.ttc = hishighests.ttc * 2
+
+                        hishighests.texp = CInt(highestfromDB("mexp").ToString)
+                    End While
+                End If
+                highestfromDB.Close()
+                highestfromDB = Nothing
+
+
+            ElseIf dma = tools.displaymode.percentage_absolute Or dma = tools.displaymode.stars Then
+                ' Percentage_absolute and stars share this fixed scale: 50 for every skill, but 20
+                ' for tc. This tc value is used as it is, with no doubling.
+                hishighests.tpos = 50
+                hishighests.tvis = 50
+                hishighests.tint = 50
+                hishighests.tfoo = 50
+                hishighests.tcar = 50
+                hishighests.ttac = 50
+                hishighests.tblo = 50
+                hishighests.tpas = 50
+                hishighests.tcat = 50
+                hishighests.tkic = 50
+                hishighests.tpun = 50
+                hishighests.tspe = 50
+                hishighests.tstr = 50
+                hishighests.tagi = 50
+                hishighests.tsta = 50
+                hishighests.ttc = 20
+                hishighests.texp = 50
+            End If
+
+            'get latest roster
+            Dim lastroster As String = ""
+            ' Sorting descending with top 1 gives the newest store date, so the loop reads at most
+            ' one row.
+            Dim latestrosterfromdb As OleDbDataReader = New OleDbCommand("select top 1 store_date from rosterrefresh order by store_date desc", db.DBCMD) With {
+                .CommandTimeout = 20
+            }.ExecuteReader(Data.CommandBehavior.Default)
+            If latestrosterfromdb.HasRows Then
+                While latestrosterfromdb.Read
+                    lastroster = latestrosterfromdb("store_date").ToString
+                End While
+            End If
+            latestrosterfromdb.Close()
+            latestrosterfromdb = Nothing
+
+            ' With no refresh recorded there is no store date to filter on. Exit Sub skips the
+            ' bp("") after the Try, so it is called here, and the grid stays hidden.
+            If lastroster.Length = 0 Then
+                Call status("no roster to show, please download roster first")
+                bp("")
+                Exit Sub
+            End If
+            ' The converted store date is the value passed to the roster query's storedate filter.
+            lastroster = tools.storedate_todb(lastroster)
+
+            Dim dset As DataSet = New DataSet("newDataSet")
+            Dim dt As DataTable = New DataTable("KOSTEN")
+
+            Dim c01 As DataColumn = New DataColumn("ID", GetType(Int32))
+            Dim c0 As DataColumn = New DataColumn("Name")
+            Dim c02 As DataColumn = New DataColumn("natPos")
+            Dim c03 As DataColumn = New DataColumn("planPosh")
+            Dim c04 As DataColumn = New DataColumn("planModeh")
+            Dim c1 As DataColumn = New DataColumn("QB", GetType(System.Decimal))
+            Dim c2 As DataColumn = New DataColumn("RB", GetType(System.Decimal))
+            Dim c3 As DataColumn = New DataColumn("FB", GetType(System.Decimal))
+            Dim c4 As DataColumn = New DataColumn("WR", GetType(System.Decimal))
+            Dim c5 As DataColumn = New DataColumn("TE", GetType(System.Decimal))
+            Dim c6 As DataColumn = New DataColumn("OT", GetType(System.Decimal))
+            Dim c7 As DataColumn = New DataColumn("OG", GetType(System.Decimal))
+            Dim c8 As DataColumn = New DataColumn("OC", GetType(System.Decimal))
+            Dim c9 As DataColumn = New DataColumn("NT", GetType(System.Decimal))
+            Dim c10 As DataColumn = New DataColumn("DT", GetType(System.Decimal))
+            Dim c11 As DataColumn = New DataColumn("DE", GetType(System.Decimal))
+            Dim c12 As DataColumn = New DataColumn("MLB", GetType(System.Decimal))
+            Dim c13 As DataColumn = New DataColumn("OLB", GetType(System.Decimal))
+            Dim c14 As DataColumn = New DataColumn("CB", GetType(System.Decimal))
+            Dim c15 As DataColumn = New DataColumn("SS", GetType(System.Decimal))
+            Dim c16 As DataColumn = New DataColumn("FS", GetType(System.Decimal))
+            Dim c17 As DataColumn = New DataColumn("K", GetType(System.Decimal))
+            Dim c18 As DataColumn = New DataColumn("P", GetType(System.Decimal))
+            Dim c19 As DataColumn = New DataColumn("G", GetType(System.Decimal))
+            Dim c20 As DataColumn = New DataColumn("KR", GetType(System.Decimal))
+
+            ' The order of this array sets the grid column order. The combo inserts below and the
+            ' restored widths both depend on that order.
+            dt.Columns.AddRange(New DataColumn() {c01, c0, c02, c03, c04, c1, c2, c3, c4, c5, c6, c7, c8, c9, c10, c11, c12, c13, c14, c15, c16, c17, c18, c19, c20})
+            Dim nr As DataRow
+
+            dset.Tables.Add(dt)
+
+            'add name, posassigned. now loop thru positions and write calculated skill for position (is any exists in weights table)
+            'then show as grid
+
+            wpos.Visible = False
+            ' The left join keeps players who have no plannedPos row. For them, planPosb reads as
+            ' DBNull and ends up as an empty string in planPosh. b.planPos gets its own alias so
+            ' the planned value has a distinct name in the joined row.
+            Dim poscmd As OleDbCommand = New OleDbCommand("select *,b.planPos as planPosb from roster as a left join plannedPos as b on a.giid=b.pp_giid  where storedate=? order by natPos, name", db.DBCMD) With {
+                .CommandTimeout = 20
+            }
+            ' OleDb parameters bind by position, not by name. This value fills the single ? in the
+            ' storedate filter.
+            poscmd.Parameters.AddWithValue("?", lastroster)
+            Dim posckd As OleDbDataReader = poscmd.ExecuteReader(Data.CommandBehavior.Default)
+            If posckd.HasRows Then
+                While posckd.Read
+
+                    'calc positions
+                    Dim vpos As Integer
+                    Dim vvis As Integer
+                    Dim vint As Integer
+                    Dim vfoo As Integer
+                    Dim vcar As Integer
+                    Dim vtac As Integer
+                    Dim vblo As Integer
+                    Dim vpas As Integer
+                    Dim vcat As Integer
+                    Dim vkic As Integer
+                    Dim vpun As Integer
+                    Dim vspe As Integer
+                    Dim vstr As Integer
+                    Dim vagi As Integer
+                    Dim vsta As Integer
+                    Dim vtc As Integer
+                    Dim vmorale As Integer
+
+                    Dim printskillpos As String = ""
+
+                    nr = dt.NewRow
+                    ' The ID column is Int32, so this text is converted when it is stored. If it
+                    ' is not numeric, the row fails and the load stops.
+                    nr("ID") = posckd("giid").ToString
+                    nr("Name") = posckd("name").ToString
+
+                    nr("natPos") = posckd("natpos").ToString
+                    printskillpos = posckd("natpos").ToString
+                    nr("planPosh") = posckd("planPosb").ToString
+                    nr("planModeh") = posckd("planMode").ToString
+
+                    vpos = CInt(posckd("sk_POS").ToString)
+                    vvis = CInt(posckd("sk_VIS").ToString)
+                    vint = CInt(posckd("sk_INT").ToString)
+                    vfoo = CInt(posckd("sk_FOO").ToString)
+                    vcar = CInt(posckd("sk_CAR").ToString)
+                    vtac = CInt(posckd("sk_TAC").ToString)
+                    vblo = CInt(posckd("sk_BLO").ToString)
+                    vpas = CInt(posckd("sk_PAS").ToString)
+                    vcat = CInt(posckd("sk_CAT").ToString)
+                    vkic = CInt(posckd("sk_KIC").ToString)
+                    vpun = CInt(posckd("sk_PUN").ToString)
+                    vspe = CInt(posckd("sk_SPE").ToString)
+                    vstr = CInt(posckd("sk_STR").ToString)
+                    vagi = CInt(posckd("sk_AGI").ToString)
+                    vsta = CInt(posckd("sk_STA").ToString)
+                    vtc = CInt(posckd("sk_TC").ToString)
+                    vmorale = CInt(posckd("sk_EXP").ToString)
+
+                    Dim posimweightarray As Integer = 0
+                    Dim sprintout As String = ""
+                    Dim printme As Boolean = False
+
+                    'load position array for QB
+                    posimweightarray = weightcalc.checkposarray(weights, "QB")
+                    If posimweightarray >= 0 Then
+                        nr("QB") = weightcalc.calcposition(sprintout, "Quarterback", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        If printme Then status("calculated skill for QB:" & sprintout)
+                    Else
+                        nr("QB") = "0"
+                    End If
+
+                    'load position for RB
+                    posimweightarray = weightcalc.checkposarray(weights, "RB")
+                    If posimweightarray >= 0 Then
+                        nr("RB") = weightcalc.calcposition(sprintout, "Runningback", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        If printme Then status("calculated skill for RB:" & sprintout)
+                    Else
+                        nr("RB") = "0"
+                    End If
+
+                    'load position for fb
+                    posimweightarray = weightcalc.checkposarray(weights, "FB")
+                    If posimweightarray >= 0 Then
+                        nr("FB") = weightcalc.calcposition(sprintout, "Fullback", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        If printme Then status("calculated skill for RB:" & sprintout)
+                    Else
+                        nr("FB") = "0"
+                    End If
+
+                    'load position for wr
+                    posimweightarray = weightcalc.checkposarray(weights, "WR")
+                    If posimweightarray >= 0 Then
+                        nr("WR") = weightcalc.calcposition(sprintout, "Wide Receiver", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        If printme Then status("calculated skill for WR:" & sprintout)
+                    Else
+                        nr("WR") = "0"
+                    End If
+
+                    'load position for te
+                    posimweightarray = weightcalc.checkposarray(weights, "TE")
+                    If posimweightarray >= 0 Then
+                        nr("TE") = weightcalc.calcposition(sprintout, "Tight End", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        If printme Then status("calculated skill for TE:" & sprintout)
+                    Else
+                        nr("TE") = "0"
+                    End If
+
+                    'load position for ot
+                    posimweightarray = weightcalc.checkposarray(weights, "OT")
+                    If posimweightarray >= 0 Then
+                        nr("OT") = weightcalc.calcposition(sprintout, "Offensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        If printme Then status("calculated skill for OL:" & sprintout)
+                    Else
+                        nr("OT") = "0"
+                    End If
+
+                    'load position for og
+                    posimweightarray = weightcalc.checkposarray(weights, "OG")
+                    If posimweightarray >= 0 Then
+                        nr("OG") = weightcalc.calcposition(sprintout, "Offensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        If printme Then status("calculated skill for OL:" & sprintout)
+                    Else
+                        nr("OG") = "0"
+                    End If
+
+                    'load position for oc
+                    posimweightarray = weightcalc.checkposarray(weights, "OC")
+                    If posimweightarray >= 0 Then
+                        nr("OC") = weightcalc.calcposition(sprintout, "Offensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        If printme Then status("calculated skill for OL:" & sprintout)
+                    Else
+                        nr("OC") = "0"
+                    End If
+
+                    'load position for nt
+                    posimweightarray = weightcalc.checkposarray(weights, "NT")
+                    If posimweightarray >= 0 Then
+                        nr("NT") = weightcalc.calcposition(sprintout, "Defensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        If printme Then status("calculated skill for DL:" & sprintout)
+                    Else
+                        nr("NT") = "0"
+                    End If
+
+
+                    'load position for dt
+                    posimweightarray = weightcalc.checkposarray(weights, "DT")
+                    If posimweightarray >= 0 Then
+                        nr("DT") = weightcalc.calcposition(sprintout, "Defensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        If printme Then status("calculated skill for DL:" & sprintout)
+                    Else
+                        nr("DT") = "0"
+                    End If
+
+                    'load position for de
+                    posimweightarray = weightcalc.checkposarray(weights, "DE")
+                    If posimweightarray >= 0 Then
+                        nr("DE") = weightcalc.calcposition(sprintout, "Defensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        If printme Then status("calculated skill for DL:" & sprintout)
+                    Else
+                        nr("DE") = "0"
+                    End If
+
+                    'load position for mlb
+                    posimweightarray = weightcalc.checkposarray(weights, "MLB")
+                    If posimweightarray >= 0 Then
+                        nr("MLB") = weightcalc.calcposition(sprintout, "Linebacker", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        If printme Then status("calculated skill for LB:" & sprintout)
+                    Else
+                        nr("MLB") = "0"
+                    End If
+
+                    'load position for olb
+                    posimweightarray = weightcalc.checkposarray(weights, "OLB")
+                    If posimweightarray >= 0 Then
+                        nr("OLB") = weightcalc.calcposition(sprintout, "Linebacker", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        If printme Then status("calculated skill for LB:" & sprintout)
+                    Else
+                        nr("OLB") = "0"
+                    End If
+
+                    'load position for cb
+                    posimweightarray = weightcalc.checkposarray(weights, "CB")
+                    If posimweightarray >= 0 Then
+                        nr("CB") = weightcalc.calcposition(sprintout, "Cornerback", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        If printme Then status("calculated skill for CB:" & sprintout)
+                    Else
+                        nr("CB") = "0"
+                    End If
+
+
+                    'load position for ss
+                    posimweightarray = weightcalc.checkposarray(weights, "SS")
+                    If posimweightarray >= 0 Then
+                        nr("SS") = weightcalc.calcposition(sprintout, "Safety", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        If printme Then status("calculated skill for SF:" & sprintout)
+                    Else
+                        nr("SS") = "0"
+                    End If
+
+                    'load position for fs
+                    posimweightarray = weightcalc.checkposarray(weights, "FS")
+                    If posimweightarray >= 0 Then
+                        nr("FS") = weightcalc.calcposition(sprintout, "Safety", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        If printme Then status("calculated skill for SF:" & sprintout)
+                    Else
+                        nr("FS") = "0"
+                    End If
+
+                    'load position for k
+                    posimweightarray = weightcalc.checkposarray(weights, "K")
+                    If posimweightarray >= 0 Then
+                        nr("K") = weightcalc.calcposition(sprintout, "Kicker", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        If printme Then status("calculated skill for K:" & sprintout)
+                    Else
+                        nr("K") = "0"
+                    End If
+
+                    'load position for p
+                    posimweightarray = weightcalc.checkposarray(weights, "P")
+                    If posimweightarray >= 0 Then
+                        nr("P") = weightcalc.calcposition(sprintout, "Punter", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        If printme Then status("calculated skill for K:" & sprintout)
+                    Else
+                        nr("P") = "0"
+                    End If
+
+                    'load position for G
+                    posimweightarray = weightcalc.checkposarray(weights, "G")
+                    If posimweightarray >= 0 Then
+                        nr("G") = weightcalc.calcposition(sprintout, "Gunner", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        If printme Then status("calculated skill for G:" & sprintout)
+                    Else
+                        nr("G") = "0"
+                    End If
+
+
+                    'load position for KR
+                    posimweightarray = weightcalc.checkposarray(weights, "KR")
+                    If posimweightarray >= 0 Then
+                        nr("KR") = weightcalc.calcposition(sprintout, "Kick Returner", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        If printme Then status("calculated skill for KR:" & sprintout)
+                    Else
+                        nr("KR") = "0"
+                    End If
+
+
+                    ' This lets the form repaint during a long roster. User input is also
+                    ' processed while the roster reader is still open.
+                    Application.DoEvents()
+                    dt.Rows.Add(nr)
+                End While
+            End If
+
+            posckd.Close()
+            posckd = Nothing
+
+            Dim defcollenight As Integer = 30
+            ' This stays False while columns are rebuilt and widths are set, and becomes True only
+            ' at the end of a successful load. A failure in between leaves it False, because the
+            ' Catch never resets it.
+            grid_storeresize = False
+
+            ' Binding the table generates one grid column per DataColumn, in table order.
+            wpos.DataSource = dt
+            wpos.DataBindings.Clear()
+
+            ' This combo has no DataPropertyName, so its cells are not bound to the table and
+            ' start empty. The stored plan is carried in the hidden planPosh column.
+            Dim chk As New DataGridViewComboBoxColumn
+            chk.HeaderText = ("planPos")
+            chk.Name = "planPos"
+            chk.Items.Add("---")
+            chk.Items.Add("Quarterback")
+            chk.Items.Add("Runningback")
+            chk.Items.Add("Fullback")
+            chk.Items.Add("Tight End")
+            chk.Items.Add("Wide Receiver")
+            chk.Items.Add("Off. Center")
+            chk.Items.Add("Off. Guard")
+            chk.Items.Add("Off. Tackle")
+            chk.Items.Add("Nose Tackle")
+            chk.Items.Add("Def. Tackle")
+            chk.Items.Add("Def. End")
+            chk.Items.Add("Cornerback")
+            chk.Items.Add("Mid. Linebacker")
+            chk.Items.Add("Out. Linebacker")
+            chk.Items.Add("Strong Safety")
+            chk.Items.Add("Free Safety")
+            chk.Items.Add("Kicker")
+            chk.Items.Add("Punter")
+            chk.Items.Add("Gunner")
+            chk.Items.Add("Kick Returner")
+
+
+            chk.Resizable = DataGridViewTriState.[True]
+            Try
+                ' When the column is absent, as on the first load, the lookup gives Nothing and
+                ' .Index throws. The empty Catch makes that case a no-op. On a reload, this
+                ' removes the combo added last time, so it is not added twice.
+                If wpos.Columns("planPos").Index > -1 Then
+                    wpos.Columns.Remove("planPos")
+                End If
+            Catch ex As Exception
+            End Try
+            ' The combo goes directly after natPos, which puts it before the planPosh and
+            ' planModeh columns.
+            wpos.Columns.Insert(wpos.Columns("natPos").Index + 1, chk)
+
+            Dim chk2 As New DataGridViewComboBoxColumn()
+            chk2.HeaderText = ("planMode")
+            chk2.Name = "planMode"
+            chk2.Items.Add("---")
+            chk2.Items.Add("Starter")
+            chk2.Items.Add("Backup")
+            chk2.Items.Add("Sell him")
+            chk2.Items.Add("Fire him")
+            chk2.Items.Add("Project")
+            chk2.Items.Add("only League/Cup")
+            chk2.Items.Add("only Friendly")
+
+            chk2.Resizable = DataGridViewTriState.[True]
+            Try
+                If wpos.Columns("planMode").Index > -1 Then
+                    wpos.Columns.Remove("planMode")
+                End If
+            Catch ex As Exception
+            End Try
+            ' Inserting at QB's index puts planMode right before the first rating column. This
+            ' runs after planPos has been inserted, so QB's index already counts it.
+            wpos.Columns.Insert(wpos.Columns("QB").Index, chk2)
+
+            ' Saved widths are applied by column position, not by name. They line up only while
+            ' the grid keeps the order built here: ID, Name, natPos, planPos, planPosh, planModeh,
+            ' planMode, then the 20 positions. Extra saved entries are ignored. A missing entry
+            ' throws for that column alone, which is reported and skipped.
+            Dim dummywidth As Integer() = readgridwidth("wpos")
+            ' A result with one entry or none counts as "nothing saved", and the default widths
+            ' below are used.
+            If dummywidth.Length > 1 Then
+                'restore column width
+                Try
+                    Dim v As Integer = 0
+                    For v = 0 To wpos.ColumnCount - 1
+                        Try
+                            wpos.Columns(v).Width = dummywidth(v)
+                        Catch ex As Exception
+                            Call status("wpos inner catch" & ex.Message)
+                        End Try
+                    Next
+                Catch ex As Exception
+                    Call status("wpos outer catch" & ex.Message)
+                End Try
+            Else
+
+                wpos.Columns("ID").Width = 0
+                wpos.Columns("Name").Width = 120
+                wpos.Columns("natPos").Width = 100
+
+                wpos.Columns("QB").Width = defcollenight
+                wpos.Columns("RB").Width = defcollenight
+                wpos.Columns("FB").Width = defcollenight
+                wpos.Columns("WR").Width = defcollenight
+                wpos.Columns("TE").Width = defcollenight
+                wpos.Columns("OT").Width = defcollenight
+                wpos.Columns("OG").Width = defcollenight
+                wpos.Columns("OC").Width = defcollenight
+                wpos.Columns("NT").Width = defcollenight
+                wpos.Columns("DT").Width = defcollenight
+                wpos.Columns("DE").Width = defcollenight
+                wpos.Columns("MLB").Width = defcollenight
+                wpos.Columns("OLB").Width = defcollenight
+                wpos.Columns("CB").Width = defcollenight
+                wpos.Columns("SS").Width = defcollenight
+                wpos.Columns("FS").Width = defcollenight
+                wpos.Columns("K").Width = defcollenight
+                wpos.Columns("P").Width = defcollenight
+                wpos.Columns("G").Width = defcollenight
+                wpos.Columns("KR").Width = defcollenight
+
+            End If
+
+            ' Column 0 is the bound ID column. It is kept in the grid, but hidden.
+            wpos.Columns(0).Visible = False
+            ' Freezing a column also freezes every column to its left. So the hidden planPosh and
+            ' planModeh, which sit between planPos and planMode, are frozen with them.
+            wpos.Columns("Name").Frozen = True
+            wpos.Columns("natPos").Frozen = True
+            wpos.Columns("planPos").Frozen = True
+            wpos.Columns("planMode").Frozen = True
+            ' The wider divider marks where the frozen player columns end and the rating columns
+            ' start.
+            wpos.Columns("planMode").DividerWidth = 2
+
+
+            ' These hold the planned position and mode read from the database. Only the combo
+            ' columns are shown.
+            wpos.Columns("planPosh").Visible = False
+            wpos.Columns("planModeh").Visible = False
+
+            'colorize the mess
+            Call makecolor_wpos()
+            wpos.Visible = True
+            wpos.Refresh()
+            Call status("weighted positions loaded")
+            grid_storeresize = True
+        Catch ex As Exception
+            Call status("loadweightedpositions failed with " & ex.Message)
+        End Try
+        ' This runs after both success and failure. It does not run on the early exit for an empty
+        ' roster, which is why that path calls it itself.
+        bp("")
+
+    End Sub
+
+
+End Class

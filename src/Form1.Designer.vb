@@ -1,0 +1,56 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tab As System.Windows.Forms.TabControl
+    Friend WithEvents tabpage1 As System.Windows.Forms.TabPage
+    Friend WithEvents tabpage2 As System.Windows.Forms.TabPage
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage4 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage5 As System.Windows.Forms.TabPage
+    Friend WithEvents stat As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents ActionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DownloadRosterToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RefreshRosterViewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents processstep As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents CloseStudioToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExportActualRostercsvToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents pb As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ExportWeightSettingsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImortWeightSettingsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents colordlg As System.Windows.Forms.ColorDialog
+    Friend WithEvents grp_roster As System.Windows.Forms.GroupBox
+    Friend WithEvents btn_storedateremark As System.Windows.Forms.Button
+    Friend WithEvents txt_storedateremark As System.Windows.Forms.TextBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents cmb_storedate As System.Windows.Forms.ComboBox
+    Friend WithEvents roster As System.Windows.Forms.DataGridView
+    Friend WithEvents grp_wpos As System.Windows.Forms.GroupBox
+    Friend WithEvents radio_asstars As System.Windows.Forms.RadioButton
+    Friend WithEvents radio_percentage_absolute As System.Windows.Forms.RadioButton
+    Friend WithEvents radio_percentage_roster As System.Windows.Forms.RadioButton
+    Friend WithEvents radio_absolute As System.Windows.Forms.RadioButton
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents wpos As System.Windows.Forms.DataGridView
+    Friend WithEvents grp_weights As System.Windows.Forms.GroupBox
+    Friend WithEvents grp_settings As System.Windows.Forms.GroupBox
+    Friend WithEvents grp_login As System.Windows.Forms.GroupBox
+    Friend WithEvents btn_savelogin As System.Windows.Forms.Button
+    Friend WithEvents txt_password As System.Windows.Forms.TextBox
+    Friend WithEvents txt_username As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents weight As System.Windows.Forms.DataGridView
+    Friend WithEvents grp_colorsettings As System.Windows.Forms.GroupBox
+    Friend WithEvents lbl_fontretire As System.Windows.Forms.Label
+    Friend WithEvents btn_fg_retire As System.Windows.Forms.Button
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+End Class
