@@ -361,14 +361,14 @@ Partial Public Class Form1
                     ReDim Readgridwidth(tmp2.Length - 1)
                     Dim d As Integer = 0
                     For d = 0 To tmp2.Length - 1
-                        Readgridwidth(d) = CInt(tmp2(d))
+                        Readgridwidth.SetValue(CInt(tmp2(d)), d)
                     Next
                 End If
             End If
 
         Catch ex As Exception
             status("readgridwidth(" & grid & ") failed with " & ex.Message)
-            Readgridwidth(0) = 0
+            Readgridwidth.SetValue(0, 0)
         End Try
 
     End Function
