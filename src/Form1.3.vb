@@ -338,7 +338,7 @@ Partial Public Class Form1
                     status("roster outer catch" & ex.Message)
                 End Try
             Else
-                roster.Columns("ID").Width = 0
+                roster.Columns("ID").Width = roster.Columns("ID").MinimumWidth
 
 
                 roster.Columns("Name").Width = 120

@@ -596,7 +596,7 @@ Partial Public Class Form1
                 End Try
             Else
 
-                wpos.Columns("ID").Width = 0
+                wpos.Columns("ID").Width = wpos.Columns("ID").MinimumWidth
                 wpos.Columns("Name").Width = 120
                 wpos.Columns("natPos").Width = 100
 
