@@ -111,6 +111,7 @@ Partial Public Class Form1
             rdr = Nothing
 
             checkweights()
+            readstyles()
             refreshcolors()
             tab.SelectTab(4)
             switchdisplay()

@@ -128,4 +128,46 @@ Module database
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Puts the stored colours back on the labels of the "set" buttons and the stored settings on
+    ''' the three checkboxes. A missing styles row is created from what the label or box holds.
+    ''' </summary>
+    Public Sub readstyles()
+        Dim styles As New Dictionary(Of String, Control) From {
+            {styletypes.backcolor_skillchange.ToString, Form1.lbl_changedskill}, {styletypes.backcolor_injured.ToString, Form1.lbl_injury},
+            {styletypes.font_cappedskill.ToString, Form1.lbl_skillcap}, {styletypes.backcolor_topskill.ToString, Form1.lbl_topvalue},
+            {styletypes.font_skillchange.ToString, Form1.lbl_font_changedskill}, {styletypes.font_injured.ToString, Form1.lbl_fontinjured},
+            {styletypes.font_topskill.ToString, Form1.lbl_fonttopvalue}, {styletypes.table_roster.ToString, Form1.lbl_tableroster},
+            {styletypes.table_weightedpositions.ToString, Form1.lbl_tablewpos}, {styletypes.table_skillweights.ToString, Form1.lbl_tableweights},
+            {styletypes.backcolor_cappedskill.ToString, Form1.lbl_bgskillcap}, {styletypes.backcolor_retire.ToString, Form1.lbl_bgretire},
+            {styletypes.font_retire.ToString, Form1.lbl_fontretire}, {styletypes.table_training.ToString, Form1.lbl_tabletraining},
+            {styletypes.backcolor_canpopup.ToString, Form1.lbl_bg_canpopup}, {styletypes.font_canpopup.ToString, Form1.lbl_font_canpopup},
+            {"color_on_popup", Form1.chk_coloronpopup}, {"no_decimals", Form1.chk_nodecimals}, {"intelligentdisplay", Form1.chk_intelligentdisplay}}
+        Try
+            For Each style As KeyValuePair(Of String, Control) In styles
+                Dim box As CheckBox = TryCast(style.Value, CheckBox)
+                Dim value As String = If(box Is Nothing, style.Value.BackColor.ToArgb.ToString, If(box.Checked, "1", "0"))
+                Dim findcmd As New OleDbCommand("select colorcode from styles where stylename=?", Form1.db.DBCMD) With {.CommandTimeout = 20}
+                findcmd.Parameters.AddWithValue("@stylename", style.Key)
+                Dim mysr As OleDbDataReader = findcmd.ExecuteReader(CommandBehavior.Default)
+                Dim found As Boolean = mysr.Read
+                If found Then value = mysr.Item("colorcode").ToString
+                mysr.Close()
+                If Not found Then
+                    Dim insertcmd As New OleDbCommand("insert into styles (stylename,colorcode) values(?,?)", Form1.db.DBCMD) With {.CommandTimeout = 20}
+                    insertcmd.Parameters.AddWithValue("@stylename", style.Key)
+                    insertcmd.Parameters.AddWithValue("@colorcode", value)
+                    insertcmd.ExecuteNonQuery()
+                End If
+                If box Is Nothing Then
+                    style.Value.BackColor = Color.FromArgb(CInt(value))
+                Else
+                    box.Checked = (value = "1")
+                End If
+            Next
+        Catch ex As System.Exception
+            Form1.status("readstyles failed with " & ex.Message)
+        End Try
+    End Sub
+
 End Module

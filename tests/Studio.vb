@@ -13,6 +13,8 @@ Public Module Studio
     Public ReadOnly Folder As String = Application.StartupPath
     Public ReadOnly Messages As New List(Of String)
     Public Answer As DialogResult = DialogResult.OK
+    ''' <summary>Answers any other modal dialog the studio opens.</summary>
+    Public Dialog As Action(Of Form)
     Private WithEvents boxes As New Windows.Forms.Timer With {.Interval = 100}
     Private site As Process
 
@@ -49,7 +51,12 @@ Public Module Studio
     ''' <summary>Clicks a tab of the main window.</summary>
     Public Sub ShowTab(index As Integer)
         Form1.tab.SelectTab(index)
-        GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Form1.tab, {EventArgs.Empty})
+        Click(Form1.tab)
+    End Sub
+
+    ''' <summary>A mouse click on a control that has no PerformClick.</summary>
+    Public Sub Click(target As Control)
+        target.GetType().GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, {EventArgs.Empty})
     End Sub
 
     ''' <summary>Saves the login on the settings tab, ticks "Force insecure connections" and downloads.</summary>
@@ -75,6 +82,8 @@ Public Module Studio
                 Dim text As FieldInfo = box.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
                 Messages.Add(If(text Is Nothing, String.Join(",", box.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Select(Function(f) f.Name)), CStr(text.GetValue(box))))
                 box.DialogResult = Answer
+            ElseIf box.Modal AndAlso Dialog IsNot Nothing Then
+                Dialog(box)
             End If
         Next
     End Sub
