@@ -78,13 +78,13 @@ Partial Public Class Form1
             ' Each checked group adds its natPos terms, each followed by "or ".
             Dim posstr As String = "and ("
             If (chk_avg_offense.Checked) Then
-                posstr = posstr & "natPos='Offensive Line' or natPos='Tight End' or natPos='Wide Receiver' or natPos='Halfback' or natPos='Fullback' or natPos='Runningback' or natPos='Quarterback' or "
+                posstr = posstr & "natPos='Offensive Lineman' or natPos='Tight End' or natPos='Wide Receiver' or natPos='Halfback' or natPos='Fullback' or natPos='Runningback' or natPos='Quarterback' or "
             End If
             If (chk_avg_defense.Checked) Then
-                posstr = posstr & " natPos='Defensive Line' or natPos='Linebacker' or natPos='Safety' or natPos='Cornerback' or "
+                posstr = posstr & " natPos='Defensive Lineman' or natPos='Linebacker' or natPos='Safety' or natPos='Cornerback' or "
             End If
             If (chk_avg_specialteam.Checked) Then
-                posstr = posstr & " natPos='Kicker' or natPos='Punter' or natPos='Kickreturner' or natPos='Gunner' or "
+                posstr = posstr & " natPos='Kicker' or natPos='Punter' or natPos='Kick Returner' or natPos='Gunner' or "
             End If
             ' "and (" is 5 characters, so a length above 5 means at least one group was added. The
             ' last 3 characters are the trailing "or " and are cut off.
@@ -346,15 +346,13 @@ Partial Public Class Form1
 
             Dim posstr As String = "and ("
             If (chk_avg_offense.Checked) Then
-                ' This offense list matches natPos='Running Back', while loadaverage matches
-                ' 'Runningback'. Editing one list does not change the other.
-                posstr = posstr & "natPos='Offensive Line' or natPos='Tight End' or natPos='Wide Receiver' or natPos='Halfback' or natPos='Fullback' or natPos='Running Back' or natPos='Quarterback' or "
+                posstr = posstr & "natPos='Offensive Lineman' or natPos='Tight End' or natPos='Wide Receiver' or natPos='Halfback' or natPos='Fullback' or natPos='Runningback' or natPos='Quarterback' or "
             End If
             If (chk_avg_defense.Checked) Then
-                posstr = posstr & " natPos='Defensive Line' or natPos='Linebacker' or natPos='Safety' or natPos='Cornerback' or "
+                posstr = posstr & " natPos='Defensive Lineman' or natPos='Linebacker' or natPos='Safety' or natPos='Cornerback' or "
             End If
             If (chk_avg_specialteam.Checked) Then
-                posstr = posstr & " natPos='Kicker' or natPos='Punter' or natPos='Kickreturner' or natPos='Gunner' or "
+                posstr = posstr & " natPos='Kicker' or natPos='Punter' or natPos='Kick Returner' or natPos='Gunner' or "
             End If
             ' Same length rule: 5 is the length of "and (" and 3 is the trailing "or " being
             ' removed.

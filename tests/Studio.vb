@@ -13,7 +13,7 @@ Public Module Studio
     Public ReadOnly Folder As String = Application.StartupPath
     Public ReadOnly Messages As New List(Of String)
     Public Answer As DialogResult = DialogResult.OK
-    ''' <summary>Answers any other modal dialog the studio opens.</summary>
+    ''' <summary>Answers the next other modal dialog the studio opens, once.</summary>
     Public Dialog As Action(Of Form)
     Private WithEvents boxes As New Windows.Forms.Timer With {.Interval = 100}
     Private site As Process
@@ -83,7 +83,9 @@ Public Module Studio
                 Messages.Add(If(text Is Nothing, String.Join(",", box.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Select(Function(f) f.Name)), CStr(text.GetValue(box))))
                 box.DialogResult = Answer
             ElseIf box.Modal AndAlso Dialog IsNot Nothing Then
-                Dialog(box)
+                Dim answer As Action(Of Form) = Dialog
+                Dialog = Nothing
+                box.BeginInvoke(Sub() answer(box))
             End If
         Next
     End Sub
@@ -91,7 +93,7 @@ Public Module Studio
     ''' <summary>One line of the 55 fields the site's player list has.</summary>
     Public Function Player(id As Integer, name As String, pos As String, skill As Double, Optional injured As Integer = 0, Optional retire As Integer = 0, Optional cap As String = "") As String
         Dim s As String = skill.ToString(Globalization.CultureInfo.InvariantCulture)
-        Dim f As New List(Of String) From {id, name, "0", pos, "25", "5000", "2", "0", "5200", "3", s, cap, s, "", s, "80"}
+        Dim f As New List(Of String) From {id, name, "0", pos, "25", "5000", "2", "0", "5200", "2.5", s, cap, s, "", s, "80"}
         f.AddRange(Enumerable.Repeat(s, 7)) : f.Add(s) : f.Add("") : f.AddRange(Enumerable.Repeat(s, 7))
         f.AddRange(Enumerable.Repeat("", 5)) : f.AddRange(Enumerable.Repeat(s, 14))
         f.AddRange({"", injured, retire, ""})
