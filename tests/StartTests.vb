@@ -8,6 +8,7 @@ Public Class StartTests
         Assert.Equal("started successfully", f.stat.Text)
         Assert.True(File.Exists(Path.Combine(Folder, "datarza.mdb")))
         Assert.True(f.tab.Enabled)
+        Assert.EndsWith(" - started successfully", f.logbox.Lines(0))
         Assert.Contains("Please provide username and password first!", Messages)
         ShowTab(3)
         Assert.Equal(20, f.weight.RowCount)

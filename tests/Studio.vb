@@ -91,9 +91,9 @@ Public Module Studio
     End Sub
 
     ''' <summary>One line of the 55 fields the site's player list has.</summary>
-    Public Function Player(id As Integer, name As String, pos As String, skill As Double, Optional injured As Integer = 0, Optional retire As Integer = 0, Optional cap As String = "") As String
+    Public Function Player(id As Integer, name As String, pos As String, skill As Double, Optional injured As Integer = 0, Optional retire As Integer = 0, Optional cap As String = "", Optional academy As Integer = 0) As String
         Dim s As String = skill.ToString(Globalization.CultureInfo.InvariantCulture)
-        Dim f As New List(Of String) From {id, name, "0", pos, "25", "5000", "2", "0", "5200", "2.5", s, cap, s, "", s, "80"}
+        Dim f As New List(Of String) From {id, name, academy, pos, "25", "5000", "2", "0", "5200", "2.5", s, cap, s, "", s, "80"}
         f.AddRange(Enumerable.Repeat(s, 7)) : f.Add(s) : f.Add("") : f.AddRange(Enumerable.Repeat(s, 7))
         f.AddRange(Enumerable.Repeat("", 5)) : f.AddRange(Enumerable.Repeat(s, 14))
         f.AddRange({"", injured, retire, ""})

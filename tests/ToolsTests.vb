@@ -1,7 +1,7 @@
 Imports System.IO
 
 Public Class ToolsTests
-    Private ReadOnly roster As String = Player(1, "Anton", "QB", 30.5) & Player(2, "Bruno", "OL", 19.5) & Player(3, "Chris", "K", 10, retire:=1) & Player(4, "Dario", "LB", 40)
+    Private ReadOnly roster As String = Player(1, "Anton", "QB", 30.5) & Player(2, "Bruno", "OL", 19.5) & Player(3, "Chris", "K", 10, retire:=1) & Player(4, "Dario", "LB", 40) & Player(5, "Emil", "RB", 12, academy:=1)
 
     Private Function Downloaded() As JalteNor.Form1
         Serve(roster, "main:40000,400,50" & vbCrLf & "visitor:15000,0,0" & vbCrLf & "clock:25000,200,20" & vbCrLf & "oclock:8000,200,250" & vbCrLf & "ticket:25,120,400" & vbCrLf)
@@ -43,6 +43,7 @@ Public Class ToolsTests
         Dim f As JalteNor.Form1 = Downloaded()
         ShowTab(7)
         Assert.Equal(30D, f.grid_average.Rows(0).Cells("POS").Value)
+        Assert.Equal(12D, f.grid_average_ya.Rows(0).Cells("POS").Value)
         f.chk_avg_offense.Checked = False
         Assert.Equal(40D, f.grid_average.Rows(0).Cells("POS").Value)
         f.chk_avg_offense.Checked = True
@@ -126,7 +127,7 @@ Public Class ToolsTests
                      x.Close()
                  End Sub
         f.TrainingMonitorToolStripMenuItem.PerformClick()
-        Assert.Equal(4, players)
+        Assert.Equal(5, players)
         Assert.Contains("&chd=t1:30.5,31.5|0,0", address)
         Assert.Contains("&chtt=Speed for Anton (ID:1)", address)
     End Sub
