@@ -12,7 +12,6 @@ Imports JalteNor
 Public Module Studio
     Public ReadOnly Folder As String = Application.StartupPath
     Public ReadOnly Messages As New List(Of String)
-    Public Answer As DialogResult = DialogResult.OK
     ''' <summary>Answers the next other modal dialog the studio opens, once.</summary>
     Public Dialog As Action(Of Form)
     Private WithEvents boxes As New Windows.Forms.Timer With {.Interval = 100}
@@ -81,7 +80,7 @@ Public Module Studio
             If box.GetType().Name = "MessageBoxForm" Then
                 Dim text As FieldInfo = box.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
                 Messages.Add(If(text Is Nothing, String.Join(",", box.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Select(Function(f) f.Name)), CStr(text.GetValue(box))))
-                box.DialogResult = Answer
+                box.DialogResult = DialogResult.OK
             ElseIf box.Modal AndAlso Dialog IsNot Nothing Then
                 Dim answer As Action(Of Form) = Dialog
                 Dialog = Nothing
