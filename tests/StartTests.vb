@@ -21,7 +21,6 @@ Public Class StartTests
     Public Sub SecondStartReusesTheDatabase()
         Serve(Player(1, "Anton", "QB", 30), Stadium)
         Start(fresh:=True)
-        Form1.txt_storedateremark.Text = ""
         Dim f As JalteNor.Form1 = Start()
         Assert.Equal("started successfully", f.stat.Text)
         Assert.DoesNotContain("added weights for Quarterback", f.logbox.Text)

@@ -42,7 +42,7 @@ Public Module Studio
         Messages.Clear()
         boxes.Start()
         Form1.Show()
-        Pump(Function() Form1.stat.Text = "started successfully" AndAlso Not Form1.Visible = False)
+        Pump(Function() Form1.stat.Text = "started successfully")
         Pump(Function() False, 1)
         Return Form1()
     End Function
