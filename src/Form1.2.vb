@@ -511,14 +511,14 @@ Partial Public Class Form1
             Dim i = 0
             For i = 0 To weight.RowCount - 1
                 If weight.Rows(i).Cells("TCh").FormattedValue.ToString = "1" Then
-                    weight.Rows(i).Cells("TC").Value = 1
+                    weight.Rows(i).Cells("TC").Value = True
                 Else
-                    weight.Rows(i).Cells("TC").Value = 0
+                    weight.Rows(i).Cells("TC").Value = False
                 End If
                 If weight.Rows(i).Cells("EXPh").FormattedValue.ToString = "1" Then
-                    weight.Rows(i).Cells("EXP").Value = 1
+                    weight.Rows(i).Cells("EXP").Value = True
                 Else
-                    weight.Rows(i).Cells("EXP").Value = 0
+                    weight.Rows(i).Cells("EXP").Value = False
                 End If
             Next
 

@@ -130,7 +130,8 @@ Module database
 
     ''' <summary>
     ''' Puts the stored colours back on the labels of the "set" buttons and the stored settings on
-    ''' the three checkboxes. A missing styles row is created from what the label or box holds.
+    ''' the three checkboxes. A missing styles row is created from what the label or box holds: a
+    ''' font_* row from the label's text colour, a table_* row from the grids' cell colour.
     ''' </summary>
     Public Sub readstyles()
         Dim styles As New Dictionary(Of String, Control) From {
@@ -146,7 +147,7 @@ Module database
         Try
             For Each style As KeyValuePair(Of String, Control) In styles
                 Dim box As CheckBox = TryCast(style.Value, CheckBox)
-                Dim value As String = If(box Is Nothing, style.Value.BackColor.ToArgb.ToString, If(box.Checked, "1", "0"))
+                Dim value As String = If(box Is Nothing, If(style.Key.StartsWith("font_"), style.Value.ForeColor, If(style.Key.StartsWith("table_"), SystemColors.Window, style.Value.BackColor)).ToArgb.ToString, If(box.Checked, "1", "0"))
                 Dim findcmd As New OleDbCommand("select colorcode from styles where stylename=?", Form1.db.DBCMD) With {.CommandTimeout = 20}
                 findcmd.Parameters.AddWithValue("@stylename", style.Key)
                 Dim mysr As OleDbDataReader = findcmd.ExecuteReader(CommandBehavior.Default)

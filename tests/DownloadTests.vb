@@ -1,7 +1,7 @@
 Imports System.IO
 
 Public Class DownloadTests
-    Private ReadOnly roster As String = Player(1, "Anton", "QB", 30) & Player(2, "Bruno", "RB", 25, injured:=3) & Player(3, "Chris", "K", 20)
+    Private ReadOnly roster As String = Player(1, "Anton", "QB", 30) & Player(2, "Bruno", "RB", 25, injured:=3) & Player(3, "Chris", "K", 20, retire:=1)
 
     <Fact>
     Public Sub DownloadStoresASnapshotAndShowsTheRoster()
@@ -11,6 +11,9 @@ Public Class DownloadTests
         Assert.Contains("parsing players completed", f.logbox.Text)
         Assert.Equal(3, f.roster.RowCount)
         Assert.Equal(1, f.cmb_storedate.Items.Count)
+        For Each cell As DataGridViewCell In f.roster.Rows.Cast(Of DataGridViewRow).Where(Function(r) CStr(r.Cells("Name").Value) <> "Anton").SelectMany(Function(r) {r.Cells("Name"), r.Cells("Age")})
+            Assert.NotEqual(cell.InheritedStyle.BackColor.ToArgb, cell.InheritedStyle.ForeColor.ToArgb)
+        Next
         Pump(Function() False, 1.2)
         Download()
         Assert.Equal(2, f.cmb_storedate.Items.Count)

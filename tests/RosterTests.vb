@@ -115,6 +115,7 @@ Public Class RosterTests
         ShowTab(2)
         Dim before As String = Row(f.wpos, "Chris").Cells("K").FormattedValue.ToString
         ShowTab(3)
+        Assert.Equal(True, f.weight.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Position").Value) = "Quarterback").Cells("TC").FormattedValue)
         Dim kicker As DataGridViewRow = f.weight.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Position").Value) = "Kicker")
         kicker.Cells("POS").Value = 100
         kicker.Cells("TC").Value = True
@@ -124,7 +125,7 @@ Public Class RosterTests
         ShowTab(3)
         kicker = f.weight.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Position").Value) = "Kicker")
         Assert.Equal(100, kicker.Cells("POS").Value)
-        Assert.Equal(1, kicker.Cells("TC").Value)
+        Assert.Equal(True, kicker.Cells("TC").Value)
         ShowTab(2)
         Assert.NotEqual(before, Row(f.wpos, "Chris").Cells("K").FormattedValue.ToString)
     End Sub
