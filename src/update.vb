@@ -13,8 +13,9 @@ Public Class update
         End Get
     End Property
     Public Function update_available(ByVal checkversion As String) As Boolean
+        Dim myhttp As HttpWebResponse = Nothing
         Try
-            Dim myhttp As HttpWebResponse = CType(CType(System.Net.WebRequest.Create(Form1.webbase & "index.php?action=RZAMSversion"), HttpWebRequest).GetResponse, System.Net.HttpWebResponse)
+            myhttp = CType(CType(System.Net.WebRequest.Create(Form1.webbase & "index.php?action=RZAMSversion"), HttpWebRequest).GetResponse, System.Net.HttpWebResponse)
             Dim rStream As IO.Stream = myhttp.GetResponseStream()
             Dim sr As StreamReader = New StreamReader(rStream, System.Text.Encoding.UTF8)
             Dim sHTML As String = sr.ReadToEnd
@@ -43,6 +44,7 @@ Public Class update
             myhttp.Close()
             Return result
         Catch ex As Exception
+            If myhttp IsNot Nothing Then myhttp.Close()
             Call adderror("update_available failed with " & ex.Message)
             Return False
         End Try
@@ -53,28 +55,33 @@ Public Class update
     Public Function downloadfile(ByVal myLink As String, ByVal myFile As String) As Boolean
         'myLink for example "http://website.com/file.txt"
         'myFile for example "C:\My Folder\test.txt"
+        Dim oWebResponse As WebResponse = Nothing
+        Dim oFileStream As FileStream = Nothing
         Try
             Dim wRemote As WebRequest
             Dim lBytesSize As Long
 
-            Dim oWebResponse As WebResponse
             Dim oWebStream As Stream
             Dim oBinaryReader As BinaryReader
-            Dim oFileStream As FileStream
             wRemote = WebRequest.Create(myLink)
             oWebResponse = wRemote.GetResponse()
             oWebStream = oWebResponse.GetResponseStream
             oBinaryReader = New BinaryReader(oWebStream)
             oFileStream = New FileStream(myFile, FileMode.Create)
             lBytesSize = oWebResponse.ContentLength
+            ' Without a Content-Length (-1) the body is read to its end.
+            If lBytesSize < 0 Then oWebStream.CopyTo(oFileStream)
 
             For i As Long = 1 To lBytesSize
                 oFileStream.WriteByte(oBinaryReader.ReadByte)
             Next
             oFileStream.Flush()
             oFileStream.Close()
+            oWebResponse.Close()
             Return True
         Catch ex As Exception
+            If oFileStream IsNot Nothing Then oFileStream.Close()
+            If oWebResponse IsNot Nothing Then oWebResponse.Close()
             Call adderror("downloadfile failed with " & ex.Message)
             Return False
         End Try

@@ -45,5 +45,20 @@ Public Class DownloadTests
         Assert.Equal("Would you like to install the updates?", Messages(Messages.Count - 2))
         Assert.Equal("new studio", File.ReadAllText(Path.Combine(Folder, "update.tmp")))
         Assert.StartsWith("downloadfile failed with", Messages.Last)
+
+        ' A server that sends the file without a Content-Length.
+        Dim server As New Net.HttpListener
+        server.Prefixes.Add("http://*:17999/")
+        server.Start()
+        server.BeginGetContext(Sub(r)
+                                   Dim c As Net.HttpListenerContext = server.EndGetContext(r)
+                                   c.Response.SendChunked = True
+                                   c.Response.OutputStream.Write(Text.Encoding.UTF8.GetBytes("chunked studio"), 0, 14)
+                                   c.Response.Close()
+                               End Sub, Nothing)
+        Net.WebRequest.DefaultWebProxy = New Net.WebProxy("http://127.0.0.1:17999")
+        Assert.True(New JalteNor.update().downloadfile(f.webbase & "downloads/RZAMS/updater.exe", Path.Combine(Folder, "updater.exe")))
+        server.Stop()
+        Assert.Equal("chunked studio", File.ReadAllText(Path.Combine(Folder, "updater.exe")))
     End Sub
 End Class
