@@ -135,14 +135,14 @@ Public Class MIVETIAParser
         Return CDbl(instring)
     End Function
     Public Function parseplayers(ByVal html As String) As RZAplayer()
-        Dim lines() As String = html.Split(vbCrLf)
+        Dim lines() As String = html.Split({vbCrLf}, StringSplitOptions.None)
         ' The upper bound is the line count minus 2, so the array holds one slot fewer than there
         ' are pieces. The text is expected to end with a line break, which leaves an empty last
         ' piece that stops the loop.
         Dim players(lines.Length - 2) As RZAplayer
 
-        ' Any exception ends parsing silently and returns the players read so far. Later slots
-        ' stay Nothing, and no error is recorded.
+        ' Any exception ends parsing, records the error and returns the players read so far.
+        ' Later slots stay Nothing.
         Try
             For i As Integer = 0 To lines.Length - 1
                 If lines(i) = "" Then
@@ -257,7 +257,7 @@ Public Class MIVETIAParser
 
             Next
         Catch ex As Exception
-
+            adderror("parseplayers:" & ex.Message)
         End Try
 
         Return players
@@ -288,6 +288,7 @@ Public Class MIVETIAParser
                     ' to it.
                     err_description = thehtml
                     bool_loginstate = False
+                    response.Close()
                     ' Upper bound 1 gives two slots, both Nothing, so callers must expect Nothing
                     ' entries.
                     Return New RZAplayer(1) {}
@@ -363,9 +364,11 @@ Public Class MIVETIAParser
                     err_description = stringformessageboard
                     bool_loginstate = False
                     thestadium.downloadsuccess = False
+                    response.Close()
                     Return thestadium
                 End If
-                get_stadium(stringformessageboard, thestadium)
+                ' The unflattened answer keeps its line breaks for the per-line parse.
+                get_stadium(thehtml, thestadium)
                 thestadium.downloadsuccess = True
             Else
                 bool_loginstate = False
