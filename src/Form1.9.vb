@@ -10,7 +10,7 @@ Partial Public Class Form1
             Dim rnorm, rhigh As Color
 
             'correct pos
-            For r = 0 To roster.RowCount - 1
+            For r = 0 To wpos.RowCount - 1
                 wpos.Rows(r).Cells("planPos").Value = wpos.Rows(r).Cells("planPosh").Value
                 ' An empty plan is shown as "---".
                 If wpos.Rows(r).Cells("planPos").FormattedValue.ToString = "" Then wpos.Rows(r).Cells("planPos").Value = "---"
@@ -54,10 +54,10 @@ Partial Public Class Form1
             Next
 
 
-            wpos.Visible = True
         Catch ex As Exception
-
+            status("makecolor_wpos failed with " & ex.Message)
         End Try
+        wpos.Visible = True
         refreshstop = False
         bp("")
     End Sub

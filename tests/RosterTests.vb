@@ -107,6 +107,16 @@ Public Class RosterTests
             Assert.NotEqual(Color.Green.ToArgb, Row(f.wpos, "Chris").Cells("QB").Style.BackColor.ToArgb)
         Next
         Assert.Equal(4, values.Distinct.Count)
+
+        ' The roster shows an older snapshot with more players than the newest one in wpos.
+        Pump(Function() False, 1.2)
+        Serve(Player(1, "Anton", "QB", 30), Stadium)
+        Download()
+        f.cmb_storedate.SelectedIndex = 1
+        ShowTab(2)
+        Assert.Equal(3, f.roster.RowCount)
+        Assert.Equal(1, f.wpos.RowCount)
+        Assert.Equal(Color.Green.ToArgb, Row(f.wpos, "Anton").Cells("QB").Style.BackColor.ToArgb)
     End Sub
 
     <Fact>
