@@ -56,6 +56,7 @@ Public Class Chart
     ''' </summary>
     Private Sub createchart()
         If cmb_player.Text.Length > 0 And cmb_skill.Text.Length > 0 Then
+            Dim reader As OleDbDataReader = Nothing
             Try
                 Dim skill As String = skillconvert(cmb_skill.Text)
                 Dim id As String = getplayerid()
@@ -65,13 +66,13 @@ Public Class Chart
                     ' which lands in the Catch.
                     Dim cmd As New OleDbCommand("select " & skill & " as mval,storedate from roster where giid=? order by storedate", Form1.db.DBCMD) With {.CommandTimeout = 20}
                     cmd.Parameters.AddWithValue("?", CLng(id))
-                    Dim reader As OleDbDataReader = cmd.ExecuteReader(CommandBehavior.Default)
+                    reader = cmd.ExecuteReader(CommandBehavior.Default)
                     Dim values As String = ""
                     Dim label As String = ""
                     Dim minx As Integer = 0
                     Dim maxy As Integer = 0
                     Dim maxx As Integer = 0
-                    Dim defaultdate As Integer = -1
+                    Dim defaultdate As Integer = Integer.MinValue
                     Dim totalvalues As Integer = 0
                     If reader.HasRows Then
                         While reader.Read
@@ -93,7 +94,7 @@ Public Class Chart
                             Dim dval As Integer = DateDiff(DateInterval.Day, Now, formdate)
                             ' Rows come ordered by storedate, so the first row is the earliest and
                             ' every x offset is zero or more days after it.
-                            If defaultdate = -1 Then defaultdate = dval
+                            If defaultdate = Integer.MinValue Then defaultdate = dval
                             dval = dval - defaultdate
                             If label.Length > 0 Then label &= ","
                             label &= dval.ToString
@@ -122,7 +123,7 @@ Public Class Chart
 
                     Dim tv As String = "https://chart.apis.google.com/chart?chs=500x300&cht=lc"
                     Dim datva As String = "&chd=t1:" & values & "|" & label
-                    Dim titles As String = "&chxt=x,y&chdlp=b&chds=" & minx.ToString & "," & maxy.ToString & "&chtt=" & cmb_skill.Text & " for " & cmb_player.Text & "&chts=000000,10"
+                    Dim titles As String = "&chxt=x,y&chdlp=b&chds=" & minx.ToString & "," & maxy.ToString & "&chtt=" & Uri.EscapeDataString(cmb_skill.Text & " for " & cmb_player.Text) & "&chts=000000,10"
                     Dim colours As String = "&chco=0000ff&chf=c,ls,90,FFFFFF,0.1,CCCCCC,0.1&chxr=0,0," & maxx.ToString & "," & requiredscalex.ToString & "|1,0," & maxy.ToString & "," & requiredscale.ToString
                     tv = tv & datva & titles & colours
                     pic.ImageLocation = tv
@@ -130,6 +131,7 @@ Public Class Chart
                     Form1.status("createchart:" & cmb_player.Text & "/" & cmb_skill.Text & " did not work")
                 End If
             Catch ex As Exception
+                If reader IsNot Nothing Then reader.Close()
                 MsgBox("an error occured: pls report this: createchart:" & ex.Message)
             End Try
         End If

@@ -120,6 +120,7 @@ Public Class export
         Return intext.Replace(".", cmb_decimal.Text)
     End Function
     Private Sub btn_export_Click(sender As Object, e As EventArgs) Handles btn_export.Click
+        Dim rsqldsuc As OleDb.OleDbDataReader = Nothing
         Try
             ' If the decimal and split characters were the same, a number like 1,5 would split
             ' into two fields.
@@ -175,7 +176,7 @@ Public Class export
                 ' players without a plannedPos row get an empty planPosb.
                 Dim rsqluc As OleDb.OleDbCommand = New OleDb.OleDbCommand("select *,b.planPos as planPosb from roster as a left join plannedPos as b on a.giid=b.pp_giid where storedate='" + keeprtz.Replace("'", "''") + "' order by natPos, name", Form1.db.DBCMD)
                 rsqluc.CommandTimeout = 20
-                Dim rsqldsuc As OleDb.OleDbDataReader = rsqluc.ExecuteReader(CommandBehavior.Default)
+                rsqldsuc = rsqluc.ExecuteReader(CommandBehavior.Default)
                 If rsqldsuc.HasRows Then
                     Do While (rsqldsuc.Read())
                         ' Implicit conversion from text: an empty or non-numeric estwage throws,
@@ -205,7 +206,7 @@ Public Class export
                         tline += rsqldsuc.Item("wwage").ToString() + ts +
                             sp(CDbl(rsqldsuc.Item("sk_EXP").ToString()).ToString) + ts +
                             sp(CDbl(rsqldsuc.Item("sk_TAL").ToString()).ToString) + ts
-                        tline += CDbl(rsqldsuc.Item("sk_TC").ToString()).ToString + ts
+                        tline += sp(CDbl(rsqldsuc.Item("sk_TC").ToString()).ToString) + ts
                         tline += rsqldsuc.Item("sk_TW").ToString() + ts
                         tline += rsqldsuc.Item("age").ToString() + ts +
                             tpw.ToString
@@ -236,7 +237,7 @@ Public Class export
 
                 Dim rsqluc As OleDb.OleDbCommand = New OleDb.OleDbCommand("select * from weights order by linetype, pos_desc_s", Form1.db.DBCMD)
                 rsqluc.CommandTimeout = 20
-                Dim rsqldsuc As OleDb.OleDbDataReader = rsqluc.ExecuteReader(CommandBehavior.Default)
+                rsqldsuc = rsqluc.ExecuteReader(CommandBehavior.Default)
                 If rsqldsuc.HasRows Then
                     Do While (rsqldsuc.Read())
                         tline += """" + rsqldsuc.Item("pos_desc").ToString() + """" + ts + """" + rsqldsuc.Item("pos_desc_s").ToString() + """" + ts
@@ -383,6 +384,7 @@ Public Class export
                 Form1.status("import from " + filename.Text + " was successful")
             End If
         Catch ex As Exception
+            If rsqldsuc IsNot Nothing Then rsqldsuc.Close()
             MsgBox("export to " + filename.Text + " failed with message " + ex.Message)
         End Try
 

@@ -61,7 +61,7 @@ Public Class ToolsTests
         Assert.StartsWith("2,""Bruno"",""Offensive Lineman"",", lines(3))
         Assert.Contains(",30.5,5000,5,2.5,", lines(4))
         Export(f.ExportActualRostercsvToolStripMenuItem, file, ";", ",")
-        Assert.Contains(";30.5;5000;5;2,5;", IO.File.ReadAllLines(file).First(Function(l) l.StartsWith("1;")))
+        Assert.Contains(";30.5;5000;5;2,5;30,5;", IO.File.ReadAllLines(file).First(Function(l) l.StartsWith("1;")))
         Assert.Equal("export to " & file & " was successful", Messages.Last)
         Export(f.ExportActualRostercsvToolStripMenuItem, file, ",", ",")
         Assert.Equal("Please use different settings for decimal and split-character", Messages.Last)
@@ -129,7 +129,7 @@ Public Class ToolsTests
         f.TrainingMonitorToolStripMenuItem.PerformClick()
         Assert.Equal(5, players)
         Assert.Contains("&chd=t1:30.5,31.5|0,0", address)
-        Assert.Contains("&chtt=Speed for Anton (ID:1)", address)
+        Assert.Contains("&chtt=Speed%20for%20Anton%20%28ID%3A1%29", address)
     End Sub
 
     <Fact>
