@@ -417,13 +417,14 @@ Module tools
     ''' thisplayer and natpos keep the values they came in with.
     ''' </summary>
     Public Sub getplayervalues(ByRef thisplayer As RZAplayer, ByRef natpos As String, ByVal storedate As String)
+        Dim mysr As OleDb.OleDbDataReader = Nothing
         Try
             Dim mycmd As New OleDbCommand("select * from roster where giid=? and storedate=?", Form1.db.DBCMD) With {
                 .CommandTimeout = 20}
             mycmd.Parameters.AddWithValue("@giid", thisplayer.id)
             ' A Nothing storedate is sent as an empty string, so the parameter always has a value.
             mycmd.Parameters.AddWithValue("@storedate", If(storedate, ""))
-            Dim mysr As OleDb.OleDbDataReader = mycmd.ExecuteReader(CommandBehavior.SingleRow)
+            mysr = mycmd.ExecuteReader(CommandBehavior.SingleRow)
             If mysr.HasRows Then
                 While mysr.Read
                     thisplayer.name = mysr.Item("name").ToString
@@ -464,6 +465,7 @@ Module tools
             mysr.Close()
             mysr = Nothing
         Catch esql As System.Exception
+            If mysr IsNot Nothing Then mysr.Close()
             Form1.status("getplayervalues(" + storedate + ") failed with " & esql.Message)
         End Try
         Exit Sub
@@ -522,8 +524,9 @@ Module tools
     ''' </summary>
     Public Function getstaffvalues() As GI_staff
         Dim res As New GI_staff
+        Dim mysr As OleDb.OleDbDataReader = Nothing
         Try
-            Dim mysr As OleDb.OleDbDataReader = (New OleDbCommand("select * from staff", Form1.db.DBCMD) With {
+            mysr = (New OleDbCommand("select * from staff", Form1.db.DBCMD) With {
                 .CommandTimeout = 20}).ExecuteReader(CommandBehavior.Default)
             If mysr.HasRows Then
                 While mysr.Read
@@ -549,6 +552,7 @@ Module tools
             mysr = Nothing
             Return (res)
         Catch esql As System.Exception
+            If mysr IsNot Nothing Then mysr.Close()
             Form1.status("getstaffvalues failed with " & esql.Message)
             Return (res)
         End Try
@@ -572,6 +576,7 @@ Module tools
     ''' </summary>
     Public Sub read_displayfilter()
         Dim ctr As Integer = 0
+        Dim mysr As OleDb.OleDbDataReader = Nothing
         Try
             ' Every entry is replaced first, so a position with no weights row keeps zero weights
             ' and an empty skillname.
@@ -600,7 +605,7 @@ Module tools
             Form1.displayfilter(19).skillshort = "KR"
             Form1.displayfilter(20).skillshort = "STCB"
 
-            Dim mysr As OleDb.OleDbDataReader = (New OleDbCommand("select * from weights", Form1.db.DBCMD) With {
+            mysr = (New OleDbCommand("select * from weights", Form1.db.DBCMD) With {
                 .CommandTimeout = 20}).ExecuteReader(CommandBehavior.Default)
             If mysr.HasRows Then
                 While mysr.Read
@@ -638,6 +643,7 @@ Module tools
             mysr = Nothing
             Form1.status("loading display filter")
         Catch esql As System.Exception
+            If mysr IsNot Nothing Then mysr.Close()
             Form1.status("read_displayfilter() failed with " & esql.Message)
         End Try
         Exit Sub

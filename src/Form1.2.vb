@@ -411,6 +411,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub loadweights()
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
             bp("load weight data")
             Dim dset As New DataSet("newDataSet")
@@ -444,7 +445,7 @@ Partial Public Class Form1
 
             dset.Tables.Add(dt)
 
-            Dim rdr As OleDb.OleDbDataReader = New OleDb.OleDbCommand("select * from weights order by linetype,pos_desc", db.DBCMD) With {.CommandTimeout = 20}.ExecuteReader(CommandBehavior.Default)
+            rdr = New OleDb.OleDbCommand("select * from weights order by linetype,pos_desc", db.DBCMD) With {.CommandTimeout = 20}.ExecuteReader(CommandBehavior.Default)
             Dim dr As DataRow
             If rdr.HasRows Then
                 Do While rdr.Read
@@ -573,6 +574,7 @@ Partial Public Class Form1
             grid_storeresize = True
             refreshstop = False
         Catch ex As Exception
+            If rdr IsNot Nothing Then rdr.Close()
             status("failed loading weight data with " & ex.Message)
         End Try
         bp("")

@@ -8,11 +8,12 @@ Partial Public Class Form1
     ''' an empty or invalid comparedate falls back to the next older one.
     ''' </summary>
     Private Sub loadroster(storedate As String, comparedate As String)
+        Dim rea As OleDbDataReader = Nothing
         Try
             bp("load roster data")
 
             ' The grid stays hidden and refreshstop stays True until the end of the Try block; a
-            ' failure on the way leaves both that way.
+            ' failure on the way is reported and shows the grid again with refreshstop False.
             roster.Visible = False
             refreshstop = True
 
@@ -135,7 +136,7 @@ Partial Public Class Form1
             cmd.Parameters.AddWithValue("@storedate", storedate)
             cmd.CommandTimeout = 20
 
-            Dim rea = cmd.ExecuteReader(CommandBehavior.Default)
+            rea = cmd.ExecuteReader(CommandBehavior.Default)
             Dim newDataRow As DataRow
             If rea.HasRows Then
                 While rea.Read
@@ -244,8 +245,8 @@ Partial Public Class Form1
             rea = Nothing
 
             Dim rowheight As Integer = 30
-            ' Stays False while columns are built and sized, and becomes True only after a
-            ' successful load.
+            ' Stays False while columns are built and sized, and becomes True again at the end of
+            ' the load or in the Catch.
             grid_storeresize = False
             roster.DataSource = dt
             roster.DataBindings.Clear()
@@ -429,7 +430,11 @@ Partial Public Class Form1
 
             bp("")
         Catch ex As Exception
+            If rea IsNot Nothing Then rea.Close()
             status("loadaverage: failed loading weight data with " + ex.Message)
+            grid_storeresize = True
+            roster.Visible = True
+            refreshstop = False
         End Try
 
     End Sub

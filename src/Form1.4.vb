@@ -7,10 +7,11 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Fills grid_average with one row of averages for senior players (academy=0) in the newest
-    ''' stored snapshot, then loads the academy grid. All failures are caught at the end and only
-    ''' reported through status.
+    ''' stored snapshot, then loads the academy grid. All failures are caught at the end, reported
+    ''' through status, and the grid is shown again.
     ''' </summary>
     Private Sub loadaverage()
+        Dim rd As OleDbDataReader = Nothing
         Try
 
             bp("load average data")
@@ -107,7 +108,6 @@ Partial Public Class Form1
                 retstr = " and (willretire=0) "
             End If
 
-            Dim rd As OleDbDataReader
             ' An aggregate without GROUP BY returns exactly one row even when nothing matches. In
             ' that case c is 0 and every AVG and SUM is NULL.
             Dim cmdt As String = "select count(*) as c,AVG(sk_RAT) as sk_RAT,AVG(age) as age,AVG(sk_POS) as sk_POS,AVG(sk_VIS) as sk_VIS,AVG(sk_INT) as sk_INT,AVG(sk_FOO) as sk_FOO,AVG(sk_CAR) as sk_CAR,AVG(sk_TAC) as sk_TAC,AVG(sk_BLO) as sk_BLO,AVG(sk_PAS) as sk_PAS,AVG(sk_CAT) as sk_CAT,AVG(sk_KIC) as sk_KIC,AVG(sk_PUN) as sk_PUN,AVG(sk_SPE) as sk_SPE,AVG(sk_STR) as sk_STR,AVG(sk_AGI) as sk_AGI,AVG(sk_STA) as sk_STA,"
@@ -274,7 +274,11 @@ Partial Public Class Form1
             ' failure means the academy grid is not refreshed.
             loadaverage_ya()
         Catch ex As Exception
+            If rd IsNot Nothing Then rd.Close()
             status("loadaverage: failed loading weight data with " & ex.Message)
+            grid_storeresize = True
+            grid_average.Visible = True
+            refreshstop = False
         End Try
 
 
@@ -286,12 +290,13 @@ Partial Public Class Form1
     ''' newest snapshot date again on its own and does not chain to any further load.
     ''' </summary>
     Private Sub loadaverage_ya()
+        Dim rd As OleDbDataReader = Nothing
         Try
             bp("load average ya data")
 
             grid_average_ya.Visible = False
 
-            ' Stays True if this load throws, because the catch only reports the error.
+            ' The catch sets it back to False if this load throws.
             refreshstop = True
             Dim login As String = ""
 
@@ -371,7 +376,6 @@ Partial Public Class Form1
                 retstr = " and (willretire=0) "
             End If
 
-            Dim rd As OleDbDataReader
             Dim cmdt As String = "select count(*) as c,AVG(sk_RAT) as sk_RAT,AVG(age) as age,AVG(sk_POS) as sk_POS,AVG(sk_VIS) as sk_VIS,AVG(sk_INT) as sk_INT,AVG(sk_FOO) as sk_FOO,AVG(sk_CAR) as sk_CAR,AVG(sk_TAC) as sk_TAC,AVG(sk_BLO) as sk_BLO,AVG(sk_PAS) as sk_PAS,AVG(sk_CAT) as sk_CAT,AVG(sk_KIC) as sk_KIC,AVG(sk_PUN) as sk_PUN,AVG(sk_SPE) as sk_SPE,AVG(sk_STR) as sk_STR,AVG(sk_AGI) as sk_AGI,AVG(sk_STA) as sk_STA,"
             ' This returns one row even when no academy player matches. In that case c is 0 and
             ' the averages are NULL.
@@ -516,7 +520,11 @@ Partial Public Class Form1
             bp("")
 
         Catch ex As Exception
+            If rd IsNot Nothing Then rd.Close()
             status("loadaverage_ya: failed loading weight data with " & ex.Message)
+            grid_storeresize = True
+            grid_average_ya.Visible = True
+            refreshstop = False
         End Try
 
 

@@ -537,6 +537,7 @@ Partial Public Class Form1
     ''' that are fully built.
     ''' </summary>
     Private Sub loadstadium()
+        Dim RRR As OleDb.OleDbDataReader = Nothing
         Try
             bp("load stadium data")
             grp_stadium.Visible = True
@@ -552,7 +553,6 @@ Partial Public Class Form1
             dtb.Columns.AddRange(New DataColumn() {col_stand, col_seat, col_exec, col_vip, col_income, col_description})
             oDataSet.Tables.Add(dtb)
             Dim adr As DataRow
-            Dim RRR As OleDb.OleDbDataReader
             Dim stadiumCommand As OleDb.OleDbCommand
             Dim seatprice As Integer = 0
             Dim execprice As Integer = 0
@@ -622,6 +622,7 @@ Partial Public Class Form1
             color_stadium()
             status("stadium data loaded")
         Catch ex As Exception
+            If RRR IsNot Nothing Then RRR.Close()
             status("failed loading stadium data with " & ex.Message)
         End Try
         bp("")

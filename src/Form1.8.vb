@@ -11,6 +11,9 @@ Partial Public Class Form1
     ''' player columns. Any exception is reported through status, and the grid is left hidden.
     ''' </summary>
     Private Sub loadweightedpositions()
+        Dim weightfromDB As OleDbDataReader = Nothing
+        Dim highestfromDB As OleDbDataReader = Nothing
+        Dim posckd As OleDbDataReader = Nothing
         Try
             bp("weighted positions")
             ' The grid stays hidden while it is rebuilt. If any step below fails, it stays hidden,
@@ -21,7 +24,7 @@ Partial Public Class Form1
                 ' Columns are unfrozen before the grid is rebound and combo columns are removed
                 ' and inserted. They are frozen again near the end. Any error here is swallowed,
                 ' so the reload goes on.
-                For intcol = 1 To wpos.Columns.Count
+                For intcol = 0 To wpos.Columns.Count - 1
                     wpos.Columns(intcol).Frozen = False
                 Next
             Catch ex As Exception
@@ -41,7 +44,7 @@ Partial Public Class Form1
             'load weights first
             'load all weights from DB
             Dim weights(19) As positionskills
-            Dim weightfromDB As OleDbDataReader = New OleDbCommand("select * from weights order by pos_desc", db.DBCMD) With {
+            weightfromDB = New OleDbCommand("select * from weights order by pos_desc", db.DBCMD) With {
                 .CommandTimeout = 20
             }.ExecuteReader(Data.CommandBehavior.Default)
             Dim intcounter As Integer = 0
@@ -97,7 +100,7 @@ Partial Public Class Form1
                 ' An aggregate with no GROUP BY always returns exactly one row, so the loop below
                 ' runs once. If the roster table is empty, every max is NULL, the first CInt
                 ' throws, and the load fails.
-                Dim highestfromDB As OleDbDataReader = New OleDbCommand("select " & _
+                highestfromDB = New OleDbCommand("select " & _
                                                                        "max(sk_POS) as mPos, " & _
                                                                        "max(sk_Vis) as mVis, " & _
                                                                        "max(sk_Int) as mInt, " & _
@@ -246,7 +249,7 @@ Partial Public Class Form1
             ' OleDb parameters bind by position, not by name. This value fills the single ? in the
             ' storedate filter.
             poscmd.Parameters.AddWithValue("?", lastroster)
-            Dim posckd As OleDbDataReader = poscmd.ExecuteReader(Data.CommandBehavior.Default)
+            posckd = poscmd.ExecuteReader(Data.CommandBehavior.Default)
             If posckd.HasRows Then
                 While posckd.Read
 
@@ -648,6 +651,9 @@ Partial Public Class Form1
             Call status("weighted positions loaded")
             grid_storeresize = True
         Catch ex As Exception
+            If weightfromDB IsNot Nothing Then weightfromDB.Close()
+            If highestfromDB IsNot Nothing Then highestfromDB.Close()
+            If posckd IsNot Nothing Then posckd.Close()
             Call status("loadweightedpositions failed with " & ex.Message)
         End Try
         ' This runs after both success and failure. It does not run on the early exit for an empty
