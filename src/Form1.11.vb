@@ -343,8 +343,11 @@ Partial Public Class Form1
         'date for roster
         Try
             Dim s_sql As String = "update rosterrefresh set remark='" & (txt_storedateremark.Text.Replace("'", "''")) & "' where store_date='" & tools.storedate_todb(cmb_storedate.Text).Replace("'", "''") & "'"
-            db.sendsql(s_sql)
-            status("remark stored")
+            If db.sendsql(s_sql) > 0 Then
+                status("remark stored")
+            Else
+                status("failed storing refresh description with " & db.clear_error & " for " & txt_storedateremark.Text)
+            End If
         Catch ex As Exception
             status("failed storing refresh description with " & ex.Message & " for " & txt_storedateremark.Text)
         End Try
@@ -354,8 +357,11 @@ Partial Public Class Form1
         'date for roster
         Try
             Dim s_sql As String = "update rosterrefresh set remark='" & (txt_storedateremark_tr.Text.Replace("'", "''")) & "' where store_date='" & tools.storedate_todb(cmb_storedate_tr.Text).Replace("'", "''") & "'"
-            db.sendsql(s_sql)
-            status("remark stored")
+            If db.sendsql(s_sql) > 0 Then
+                status("remark stored")
+            Else
+                status("failed storing refresh description with " & db.clear_error & " for " & txt_storedateremark_tr.Text)
+            End If
         Catch ex As Exception
             status("failed storing refresh description with " & ex.Message & " for " & txt_storedateremark_tr.Text)
         End Try

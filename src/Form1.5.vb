@@ -309,7 +309,7 @@ Partial Public Class Form1
             End Try
         Else
             ' planMode, Age and TW are not sized in this branch and keep the grid's default width.
-            roster_tr.Columns("ID").Width = 0
+            roster_tr.Columns("ID").Width = roster_tr.Columns("ID").MinimumWidth
             roster_tr.Columns("Name").Width = 120
             roster_tr.Columns("natPos").Width = 100
             roster_tr.Columns("planPos").Width = 50
