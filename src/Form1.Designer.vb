@@ -53,4 +53,100 @@ Partial Class Form1
     Friend WithEvents lbl_fontretire As System.Windows.Forms.Label
     Friend WithEvents btn_fg_retire As System.Windows.Forms.Button
     Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents lbl_bgretire As Label
+    Friend WithEvents btn_bg_retire As Button
+    Friend WithEvents Label20 As Label
+    Friend WithEvents lbl_bgskillcap As Label
+    Friend WithEvents btn_bg_skillcap As Button
+    Friend WithEvents Label15 As Label
+    Friend WithEvents lbl_tableweights As Label
+    Friend WithEvents btn_tableweights As Button
+    Friend WithEvents Label21 As Label
+    Friend WithEvents lbl_tablewpos As Label
+    Friend WithEvents btn_tablewpos As Button
+    Friend WithEvents Label23 As Label
+    Friend WithEvents lbl_tableroster As Label
+    Friend WithEvents btn_tableroster As Button
+    Friend WithEvents Label25 As Label
+    Friend WithEvents Label19 As Label
+    Friend WithEvents lbl_fonttopvalue As Label
+    Friend WithEvents btn_fonttopvalue As Button
+    Friend WithEvents Label13 As Label
+    Friend WithEvents lbl_fontinjured As Label
+    Friend WithEvents btn_fontinjured As Button
+    Friend WithEvents Label16 As Label
+    Friend WithEvents lbl_font_changedskill As Label
+    Friend WithEvents btn_fontchangedskill As Button
+    Friend WithEvents Label18 As Label
+    Friend WithEvents Label9 As Label
+    Friend WithEvents Label8 As Label
+    Friend WithEvents lbl_topvalue As Label
+    Friend WithEvents btn_topvalue As Button
+    Friend WithEvents Label14 As Label
+    Friend WithEvents lbl_skillcap As Label
+    Friend WithEvents btn_skillcap As Button
+    Friend WithEvents Label12 As Label
+    Friend WithEvents lbl_injury As Label
+    Friend WithEvents btn_injured As Button
+    Friend WithEvents Label10 As Label
+    Friend WithEvents lbl_changedskill As Label
+    Friend WithEvents btn_changedskill As Button
+    Friend WithEvents Label7 As Label
+    Friend WithEvents grp_log As GroupBox
+    Friend WithEvents logbox As TextBox
+    Friend WithEvents MaintenanceToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents DeleteRosterToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CheckForUpdatesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents grp_training As GroupBox
+    Friend WithEvents btn_storedateremark_tr As Button
+    Friend WithEvents txt_storedateremark_tr As TextBox
+    Friend WithEvents Label11 As Label
+    Friend WithEvents Label17 As Label
+    Friend WithEvents cmb_storedate_tr As ComboBox
+    Friend WithEvents roster_tr As DataGridView
+    Friend WithEvents lbl_tabletraining As Label
+    Friend WithEvents btn_tabletraining As Button
+    Friend WithEvents Label26 As Label
+    Friend WithEvents TabPage6 As TabPage
+    Friend WithEvents RefreshTrainingViewToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents grp_staff_stadium As GroupBox
+    Friend WithEvents TabPage7 As TabPage
+    Friend WithEvents lbl_font_canpopup As Label
+    Friend WithEvents btn_font_canpopup As Button
+    Friend WithEvents Label36 As Label
+    Friend WithEvents lbl_bg_canpopup As Label
+    Friend WithEvents btn_bg_canpopup As Button
+    Friend WithEvents Label43 As Label
+    Friend WithEvents Label35 As Label
+    Friend WithEvents cmb_comparedate As ComboBox
+    Friend WithEvents Label38 As Label
+    Friend WithEvents cmb_comparedate_tr As ComboBox
+    Friend WithEvents TabPage8 As TabPage
+    Friend WithEvents chk_coloronpopup As CheckBox
+    Friend WithEvents chk_nodecimals As CheckBox
+    Friend WithEvents chk_intelligentdisplay As CheckBox
+    Friend WithEvents TrainingMonitorToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+    Friend WithEvents grp_averages As GroupBox
+    Friend WithEvents Label27 As Label
+    Friend WithEvents grid_average_ya As DataGridView
+    Friend WithEvents Label22 As Label
+    Friend WithEvents grid_average As DataGridView
+    Friend WithEvents grp_stadium As GroupBox
+    Friend WithEvents g_stadium As DataGridView
+    Friend WithEvents chk_avg_specialteam As CheckBox
+    Friend WithEvents chk_avg_defense As CheckBox
+    Friend WithEvents chk_avg_offense As CheckBox
+    Friend WithEvents chk_average_includeretiring As CheckBox
+    Friend WithEvents forceinsecure As CheckBox
+    Friend WithEvents LabelInterfaceaddress As Label
+
+    Private Enum dgv_sortmode As Integer
+        asc = 1
+        desc = 2
+    End Enum
+
+    Public Enum enum_license As Integer
+        full = 3
+    End Enum
 End Class
