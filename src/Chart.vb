@@ -5,7 +5,7 @@ Public Class Chart
     End Sub
     Public Sub init()
         'list all players
-        Dim reader As OleDbDataReader = New OleDbCommand("select distinct giid,name from roster order by name", Form1.db.DBCMD) With {.CommandTimeout = 20}.ExecuteReader(CommandBehavior.Default)
+        Dim reader As OleDbDataReader = New OleDbCommand("select distinct giid,name from roster order by name", Form1.db.dbconnection) With {.CommandTimeout = 20}.ExecuteReader(CommandBehavior.Default)
         ' The player list is only cleared when rows come back, so an empty roster leaves earlier
         ' entries in place.
         If reader.HasRows Then
@@ -64,7 +64,7 @@ Public Class Chart
                     ' The column name comes only from skillconvert's fixed list, and the player id
                     ' is bound to the positional ? parameter. CLng throws on a non-numeric id,
                     ' which lands in the Catch.
-                    Dim cmd As New OleDbCommand("select " & skill & " as mval,storedate from roster where giid=? order by storedate", Form1.db.DBCMD) With {.CommandTimeout = 20}
+                    Dim cmd As New OleDbCommand("select " & skill & " as mval,storedate from roster where giid=? order by storedate", Form1.db.dbconnection) With {.CommandTimeout = 20}
                     cmd.Parameters.AddWithValue("?", CLng(id))
                     reader = cmd.ExecuteReader(CommandBehavior.Default)
                     Dim values As String = ""

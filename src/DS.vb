@@ -5,7 +5,7 @@
 Public Class DS
     Private str_version As String = "0.0.0.2"
     'Connection to DB
-    Public DBCMD As OleDb.OleDbConnection
+    Public dbconnection As OleDb.OleDbConnection
 
     Private str_dbpath As String = ""
     Private b_isconnected As Boolean = False
@@ -143,7 +143,7 @@ Public Class DS
             Dim oledbc As OleDb.OleDbCommand
 
             strsql = "select " & rowname & " from " & tablename
-            oledbc = New OleDb.OleDbCommand(strsql, DBCMD)
+            oledbc = New OleDb.OleDbCommand(strsql, dbconnection)
             oledbc.CommandTimeout = 20
             Dim oleDR As OleDb.OleDbDataReader = oledbc.ExecuteReader(CommandBehavior.SingleResult)
             If oleDR.HasRows Then
@@ -164,7 +164,7 @@ Public Class DS
             Dim oledbc As OleDb.OleDbCommand
 
             strsql = "select * from " & tablename
-            oledbc = New OleDb.OleDbCommand(strsql, DBCMD)
+            oledbc = New OleDb.OleDbCommand(strsql, dbconnection)
             oledbc.CommandTimeout = 20
             Dim oleDR As OleDb.OleDbDataReader = oledbc.ExecuteReader(CommandBehavior.SingleResult)
             If oleDR.HasRows Then
@@ -209,9 +209,9 @@ Public Class DS
         Try
 
             'database verbinden
-            DBCMD = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & path_to_db & ";")
+            dbconnection = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & path_to_db & ";")
 
-            DBCMD.Open()
+            dbconnection.Open()
             b_isconnected = True
             Return True
 
@@ -231,8 +231,8 @@ Public Class DS
         b_isconnected = False
         Try
 
-            DBCMD.Close()
-            DBCMD = Nothing
+            dbconnection.Close()
+            dbconnection = Nothing
             disconnect_from_db = True
         Catch ex As Exception
             str_lasterror = ex.Message
@@ -270,7 +270,7 @@ Public Class DS
 
 
             If Len(sqlstring) > 0 Then
-                Dim oCMD As OleDb.OleDbCommand = New OleDb.OleDbCommand(sqlstring, DBCMD)
+                Dim oCMD As OleDb.OleDbCommand = New OleDb.OleDbCommand(sqlstring, dbconnection)
                 ' The count passes through a string and back to Int32 by implicit conversion.
                 anz = oCMD.ExecuteNonQuery.ToString
                 Return anz

@@ -23,7 +23,7 @@ Partial Public Class Form1
 
             ' TOP 1 with descending order returns only the newest snapshot date. If rosterrefresh
             ' is empty, login stays "" when it is converted.
-            Dim dbr As OleDbDataReader = New OleDbCommand("select top 1 store_date from rosterrefresh order by store_date desc", db.DBCMD) With {.CommandTimeout = 20}.ExecuteReader(CommandBehavior.Default)
+            Dim dbr As OleDbDataReader = New OleDbCommand("select top 1 store_date from rosterrefresh order by store_date desc", db.dbconnection) With {.CommandTimeout = 20}.ExecuteReader(CommandBehavior.Default)
             If (dbr.HasRows) Then
                 While (dbr.Read())
                     login = dbr("store_date").ToString()
@@ -112,7 +112,7 @@ Partial Public Class Form1
             ' that case c is 0 and every AVG and SUM is NULL.
             Dim cmdt As String = "select count(*) as c,AVG(sk_RAT) as sk_RAT,AVG(age) as age,AVG(sk_POS) as sk_POS,AVG(sk_VIS) as sk_VIS,AVG(sk_INT) as sk_INT,AVG(sk_FOO) as sk_FOO,AVG(sk_CAR) as sk_CAR,AVG(sk_TAC) as sk_TAC,AVG(sk_BLO) as sk_BLO,AVG(sk_PAS) as sk_PAS,AVG(sk_CAT) as sk_CAT,AVG(sk_KIC) as sk_KIC,AVG(sk_PUN) as sk_PUN,AVG(sk_SPE) as sk_SPE,AVG(sk_STR) as sk_STR,AVG(sk_AGI) as sk_AGI,AVG(sk_STA) as sk_STA,"
             cmdt = cmdt & "AVG(sk_TAL) as sk_TAL,AVG(sk_EXP) as sk_EXP,AVG(sk_TC) as sk_TC,AVG(sk_TW) as sk_TW,AVG(sk_MOR) as sk_MOR,AVG(wwage) as wwage,SUM(wwage) as wwagesum,AVG(estwage) as estwage,SUM(estwage) as estwagesum from roster where academy=0 " & posstr & retstr & " and storedate=?"
-            Dim cmd As OleDbCommand = New OleDbCommand(cmdt, db.DBCMD) With {.CommandTimeout = 20}
+            Dim cmd As OleDbCommand = New OleDbCommand(cmdt, db.dbconnection) With {.CommandTimeout = 20}
             ' OleDb binds ? placeholders by position, so this parameter name is not used for
             ' matching. The query has a single placeholder.
             cmd.Parameters.AddWithValue("@storedate", login)
@@ -300,7 +300,7 @@ Partial Public Class Form1
             refreshstop = True
             Dim login As String = ""
 
-            Dim dbr As OleDbDataReader = New OleDbCommand("select top 1 store_date from rosterrefresh order by store_date desc", db.DBCMD) With {.CommandTimeout = 20}.ExecuteReader(CommandBehavior.Default)
+            Dim dbr As OleDbDataReader = New OleDbCommand("select top 1 store_date from rosterrefresh order by store_date desc", db.dbconnection) With {.CommandTimeout = 20}.ExecuteReader(CommandBehavior.Default)
             If (dbr.HasRows) Then
                 While (dbr.Read())
                     login = dbr("store_date").ToString()
@@ -380,7 +380,7 @@ Partial Public Class Form1
             ' This returns one row even when no academy player matches. In that case c is 0 and
             ' the averages are NULL.
             cmdt = cmdt & "AVG(sk_TAL) as sk_TAL,AVG(sk_EXP) as sk_EXP,AVG(sk_TC) as sk_TC,AVG(sk_TW) as sk_TW,AVG(sk_MOR) as sk_MOR,AVG(wwage) as wwage,SUM(wwage) as wwagesum,AVG(estwage) as estwage,SUM(estwage) as estwagesum from roster where academy=1 " & posstr & retstr & " and storedate=?"
-            Dim cmd As OleDbCommand = New OleDbCommand(cmdt, db.DBCMD) With {.CommandTimeout = 20}
+            Dim cmd As OleDbCommand = New OleDbCommand(cmdt, db.dbconnection) With {.CommandTimeout = 20}
             cmd.Parameters.AddWithValue("@storedate", login)
             rd = cmd.ExecuteReader(CommandBehavior.Default)
             If (rd.HasRows) Then

@@ -313,7 +313,7 @@ Partial Public Class Form1
         Try
             Dim peerreader As OleDb.OleDbDataReader
             Dim newOleDbCommand As OleDb.OleDbCommand
-            newOleDbCommand = New OleDb.OleDbCommand("select store_date from rosterrefresh order by store_date desc", db.DBCMD)
+            newOleDbCommand = New OleDb.OleDbCommand("select store_date from rosterrefresh order by store_date desc", db.dbconnection)
             newOleDbCommand.CommandTimeout = 20
             peerreader = newOleDbCommand.ExecuteReader(CommandBehavior.Default)
             cmb_storedate.Items.Clear()
@@ -359,7 +359,7 @@ Partial Public Class Form1
         Try
             Dim peerreader As OleDb.OleDbDataReader
             Dim newOleDbCommand As OleDb.OleDbCommand
-            newOleDbCommand = New OleDb.OleDbCommand("select store_date from rosterrefresh order by store_date desc", db.DBCMD)
+            newOleDbCommand = New OleDb.OleDbCommand("select store_date from rosterrefresh order by store_date desc", db.dbconnection)
             newOleDbCommand.CommandTimeout = 20
             peerreader = newOleDbCommand.ExecuteReader(CommandBehavior.Default)
             cmb_storedate_tr.Items.Clear()
@@ -559,7 +559,7 @@ Partial Public Class Form1
             Dim vipprice As Integer = 0
             ' The row with s_order 5 holds the ticket prices, not a stand. If several rows match,
             ' the last one read wins; if none match, the prices stay 0 and every Income is 0.
-            stadiumCommand = New OleDb.OleDbCommand("select * from stadium where s_order=5", db.DBCMD)
+            stadiumCommand = New OleDb.OleDbCommand("select * from stadium where s_order=5", db.dbconnection)
             stadiumCommand.CommandTimeout = 20
             RRR = stadiumCommand.ExecuteReader(CommandBehavior.Default)
             If RRR.HasRows Then
@@ -573,7 +573,7 @@ Partial Public Class Form1
             RRR.Close()
             RRR = Nothing
             ' Rows below 5 are the stands, listed in s_order order.
-            stadiumCommand = New OleDb.OleDbCommand("select * from stadium where s_order < 5 order by s_order", db.DBCMD)
+            stadiumCommand = New OleDb.OleDbCommand("select * from stadium where s_order < 5 order by s_order", db.dbconnection)
             stadiumCommand.CommandTimeout = 20
             RRR = stadiumCommand.ExecuteReader(CommandBehavior.Default)
             If RRR.HasRows Then

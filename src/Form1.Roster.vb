@@ -21,7 +21,7 @@ Partial Public Class Form1
 
             If storedate.Length = 0 Then
                 ' Newest snapshot first; top 1 means the loop reads at most one row.
-                Dim cmdg As OleDbCommand = New OleDbCommand("select top 1 store_date,remark from rosterrefresh order by store_date desc", db.DBCMD)
+                Dim cmdg As OleDbCommand = New OleDbCommand("select top 1 store_date,remark from rosterrefresh order by store_date desc", db.dbconnection)
                 cmdg.CommandTimeout = 20
 
                 Dim reaid = cmdg.ExecuteReader(CommandBehavior.Default)
@@ -35,7 +35,7 @@ Partial Public Class Form1
                 reaid.Close()
                 reaid = Nothing
             Else
-                Dim cmdg As OleDbCommand = New OleDbCommand("select remark from rosterrefresh where store_date = ?", db.DBCMD)
+                Dim cmdg As OleDbCommand = New OleDbCommand("select remark from rosterrefresh where store_date = ?", db.dbconnection)
                 cmdg.Parameters.AddWithValue("@store_date", tools.storedate_todb(storedate))
                 cmdg.CommandTimeout = 20
 
@@ -62,7 +62,7 @@ Partial Public Class Form1
             If comparedate = "" Then
                 ' Strictly older only; if no older snapshot exists, comparedate stays empty and no
                 ' compare colouring is done.
-                Dim cmdg As OleDbCommand = New OleDbCommand("select top 1 store_date from rosterrefresh where store_date < ? order by store_date desc", db.DBCMD)
+                Dim cmdg As OleDbCommand = New OleDbCommand("select top 1 store_date from rosterrefresh where store_date < ? order by store_date desc", db.dbconnection)
                 cmdg.Parameters.AddWithValue("@store_date", tools.storedate_todb(storedate))
                 cmdg.CommandTimeout = 20
 
@@ -132,7 +132,7 @@ Partial Public Class Form1
             ' The join is a left join, so players without a plannedPos row still load with an
             ' empty plan. planPos is aliased as planPosb so the plannedPos value is read under its
             ' own name.
-            Dim cmd As OleDbCommand = New OleDbCommand("select *,b.planPos as planPosb from roster as a left join plannedPos as b on a.giid=b.pp_giid where storedate = ? order by natPos, name", db.DBCMD)
+            Dim cmd As OleDbCommand = New OleDbCommand("select *,b.planPos as planPosb from roster as a left join plannedPos as b on a.giid=b.pp_giid where storedate = ? order by natPos, name", db.dbconnection)
             cmd.Parameters.AddWithValue("@storedate", storedate)
             cmd.CommandTimeout = 20
 

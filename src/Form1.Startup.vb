@@ -65,7 +65,7 @@ Partial Public Class Form1
             End If
 
             pbar(60, True)
-            Dim rdr As OleDb.OleDbDataReader = New OleDb.OleDbCommand("select * from personal", db.DBCMD) With {.CommandTimeout = 20}.ExecuteReader(CommandBehavior.Default)
+            Dim rdr As OleDb.OleDbDataReader = New OleDb.OleDbCommand("select * from personal", db.dbconnection) With {.CommandTimeout = 20}.ExecuteReader(CommandBehavior.Default)
             If rdr.HasRows Then
                 Do While rdr.Read
                     txt_username.Text = rdr("uname").ToString
@@ -82,7 +82,7 @@ Partial Public Class Form1
                 needlogin = True
             End If
 
-            Dim rdr2 As OleDb.OleDbDataReader = New OleDb.OleDbCommand("select * from settings", db.DBCMD) With {.CommandTimeout = 20}.ExecuteReader(CommandBehavior.Default)
+            Dim rdr2 As OleDb.OleDbDataReader = New OleDb.OleDbCommand("select * from settings", db.dbconnection) With {.CommandTimeout = 20}.ExecuteReader(CommandBehavior.Default)
             If rdr2.HasRows Then
                 Do While rdr2.Read
                     If rdr2("forceinsecure").ToString = "1" Then
@@ -269,7 +269,7 @@ Partial Public Class Form1
                 cmd = cmd & "?"
                 cmd = cmd & ")"
 
-                Dim playercmd As New OleDb.OleDbCommand(cmd, db.DBCMD) With {.CommandTimeout = 20}
+                Dim playercmd As New OleDb.OleDbCommand(cmd, db.dbconnection) With {.CommandTimeout = 20}
                 playercmd.Parameters.AddWithValue("@name", dbtext(now_pl(d).name))
                 playercmd.Parameters.AddWithValue("@natPos", dbtext(now_pl(d).translate_position(now_pl(d).pos_natural)))
                 playercmd.Parameters.AddWithValue("@wwage", now_pl(d).sk_weekly_wage)
@@ -347,7 +347,7 @@ Partial Public Class Form1
         Try
             Dim tmp As String = ""
 
-            Dim rdr As OleDb.OleDbDataReader = New OleDb.OleDbCommand("select top 1 gwidth from gridwidth where gname = '" & grid & "'", db.DBCMD) With {.CommandTimeout = 20}.ExecuteReader(CommandBehavior.Default)
+            Dim rdr As OleDb.OleDbDataReader = New OleDb.OleDbCommand("select top 1 gwidth from gridwidth where gname = '" & grid & "'", db.dbconnection) With {.CommandTimeout = 20}.ExecuteReader(CommandBehavior.Default)
             If rdr.HasRows Then
                 Do While rdr.Read()
                     tmp = rdr("gwidth").ToString
@@ -445,7 +445,7 @@ Partial Public Class Form1
 
             dset.Tables.Add(dt)
 
-            rdr = New OleDb.OleDbCommand("select * from weights order by linetype,pos_desc", db.DBCMD) With {.CommandTimeout = 20}.ExecuteReader(CommandBehavior.Default)
+            rdr = New OleDb.OleDbCommand("select * from weights order by linetype,pos_desc", db.dbconnection) With {.CommandTimeout = 20}.ExecuteReader(CommandBehavior.Default)
             Dim dr As DataRow
             If rdr.HasRows Then
                 Do While rdr.Read

@@ -18,7 +18,7 @@ Partial Public Class Form1
         ' An empty storedate picks the newest row of rosterrefresh. If that table is empty,
         ' storedate and remark both stay empty.
         If storedate.Length = 0 Then
-            Dim reader As New OleDbCommand("select top 1 store_date,remark from rosterrefresh order by store_date desc", db.DBCMD)
+            Dim reader As New OleDbCommand("select top 1 store_date,remark from rosterrefresh order by store_date desc", db.dbconnection)
             reader.CommandTimeout = 20
             Dim r As OleDbDataReader = reader.ExecuteReader(CommandBehavior.Default)
             If r.HasRows Then
@@ -34,7 +34,7 @@ Partial Public Class Form1
             r.Close()
             r = Nothing
         Else
-            Dim reader As New OleDbCommand("select remark from rosterrefresh where store_date = ?", db.DBCMD)
+            Dim reader As New OleDbCommand("select remark from rosterrefresh where store_date = ?", db.dbconnection)
             ' OLE DB binds ? placeholders by position, not by name, so parameters must be added in
             ' placeholder order.
             reader.Parameters.AddWithValue("@store_date", storedate_todb(storedate))
@@ -62,7 +62,7 @@ Partial Public Class Form1
             ' Strictly earlier and newest first, so this finds the snapshot just before storedate.
             ' For the oldest snapshot there is none, so comparedate stays empty and the comparison
             ' coloring is skipped.
-            Dim reader As New OleDbCommand("select top 1 store_date from rosterrefresh where store_date < ? order by store_date desc", db.DBCMD)
+            Dim reader As New OleDbCommand("select top 1 store_date from rosterrefresh where store_date < ? order by store_date desc", db.dbconnection)
             reader.Parameters.AddWithValue("@store_date", storedate_todb(storedate))
             reader.CommandTimeout = 20
             Dim r As OleDbDataReader = reader.ExecuteReader(CommandBehavior.Default)
@@ -143,7 +143,7 @@ Partial Public Class Form1
 
         ' The left join keeps players without a plannedPos row. planPos is aliased as planPosb so
         ' it can be read under a name of its own next to select *.
-        Dim readerrefresh As New OleDbCommand("select *,b.planPos as planPosb from roster as a left join plannedPos as b on a.giid=b.pp_giid where storedate = ? order by natPos, name", db.DBCMD)
+        Dim readerrefresh As New OleDbCommand("select *,b.planPos as planPosb from roster as a left join plannedPos as b on a.giid=b.pp_giid where storedate = ? order by natPos, name", db.dbconnection)
         readerrefresh.Parameters.AddWithValue("@storedate", storedate)
         readerrefresh.CommandTimeout = 20
         Dim readerrefreshr As OleDbDataReader = readerrefresh.ExecuteReader(CommandBehavior.Default)

@@ -44,7 +44,7 @@ Partial Public Class Form1
             'load weights first
             'load all weights from DB
             Dim weights(19) As positionskills
-            weightfromDB = New OleDbCommand("select * from weights order by pos_desc", db.DBCMD) With {
+            weightfromDB = New OleDbCommand("select * from weights order by pos_desc", db.dbconnection) With {
                 .CommandTimeout = 20
             }.ExecuteReader(Data.CommandBehavior.Default)
             Dim intcounter As Integer = 0
@@ -118,7 +118,7 @@ Partial Public Class Form1
                                                                        "max(sk_Sta) as mSta, " & _
                                                                        "max(sk_Exp) as mExp, " & _
                                                                        "max(sk_Tc) as mTc " & _
-                                                                       " from roster", db.DBCMD) With {
+                                                                       " from roster", db.dbconnection) With {
                 .CommandTimeout = 20
             }.ExecuteReader(Data.CommandBehavior.Default)
 
@@ -179,7 +179,7 @@ Partial Public Class Form1
             Dim lastroster As String = ""
             ' Sorting descending with top 1 gives the newest store date, so the loop reads at most
             ' one row.
-            Dim latestrosterfromdb As OleDbDataReader = New OleDbCommand("select top 1 store_date from rosterrefresh order by store_date desc", db.DBCMD) With {
+            Dim latestrosterfromdb As OleDbDataReader = New OleDbCommand("select top 1 store_date from rosterrefresh order by store_date desc", db.dbconnection) With {
                 .CommandTimeout = 20
             }.ExecuteReader(Data.CommandBehavior.Default)
             If latestrosterfromdb.HasRows Then
@@ -243,7 +243,7 @@ Partial Public Class Form1
             ' The left join keeps players who have no plannedPos row. For them, planPosb reads as
             ' DBNull and ends up as an empty string in planPosh. b.planPos gets its own alias so
             ' the planned value has a distinct name in the joined row.
-            Dim poscmd As OleDbCommand = New OleDbCommand("select *,b.planPos as planPosb from roster as a left join plannedPos as b on a.giid=b.pp_giid  where storedate=? order by natPos, name", db.DBCMD) With {
+            Dim poscmd As OleDbCommand = New OleDbCommand("select *,b.planPos as planPosb from roster as a left join plannedPos as b on a.giid=b.pp_giid  where storedate=? order by natPos, name", db.dbconnection) With {
                 .CommandTimeout = 20
             }
             ' OleDb parameters bind by position, not by name. This value fills the single ? in the

@@ -7,7 +7,7 @@ Public Class Form3
         'populating and refresh the date drop down
         Try
             ' Newest first, with a 20-second command timeout.
-            Dim sqlcmd As New OleDb.OleDbCommand("select store_date from rosterrefresh order by store_date desc", Form1.db.DBCMD) With {.CommandTimeout = 20}
+            Dim sqlcmd As New OleDb.OleDbCommand("select store_date from rosterrefresh order by store_date desc", Form1.db.dbconnection) With {.CommandTimeout = 20}
             Dim r As OleDb.OleDbDataReader
             r = sqlcmd.ExecuteReader(CommandBehavior.Default)
             cmb_storedate.Items.Clear()

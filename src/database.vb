@@ -11,7 +11,7 @@ Module database
     Public Function get_remark(storedate As String) As String
         get_remark = ""
         Try
-            Dim mycmd As New OleDbCommand("select remark from rosterrefresh where store_date=?", Form1.db.DBCMD) With {
+            Dim mycmd As New OleDbCommand("select remark from rosterrefresh where store_date=?", Form1.db.dbconnection) With {
                 .CommandTimeout = 20}
             mycmd.Parameters.AddWithValue("@store_date", storedate)
             Dim mysr As OleDbDataReader = mycmd.ExecuteReader(CommandBehavior.Default)
@@ -106,13 +106,13 @@ Module database
             New Object() {"KR", "Kick Returner", linetypes.special_team, New Integer() {20, 70, 30, 70, 100, 0, 0, 0, 40, 0, 0, 100, 20, 90, 50, 0, 1}}}
         Try
             For Each p As Object() In positions
-                Dim findcmd As New OleDbCommand("select pos_desc_s from weights where pos_desc_s=?", Form1.db.DBCMD) With {.CommandTimeout = 20}
+                Dim findcmd As New OleDbCommand("select pos_desc_s from weights where pos_desc_s=?", Form1.db.dbconnection) With {.CommandTimeout = 20}
                 findcmd.Parameters.AddWithValue("@pos_desc_s", p(0))
                 Dim mysr As OleDbDataReader = findcmd.ExecuteReader(CommandBehavior.Default)
                 Dim found As Boolean = mysr.HasRows
                 mysr.Close()
                 If Not found Then
-                    Dim insertcmd As New OleDbCommand("insert into weights (pos_desc_s,pos_desc,linetype,sPOS,sVIS,sINT,sFOO,sCAR,sTAC,sBLO,sPAS,sCAT,sKIC,sPUN,sSPE,sSTR,sAGI,sSTA,sTC,sEXP) values(?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?)", Form1.db.DBCMD) With {.CommandTimeout = 20}
+                    Dim insertcmd As New OleDbCommand("insert into weights (pos_desc_s,pos_desc,linetype,sPOS,sVIS,sINT,sFOO,sCAR,sTAC,sBLO,sPAS,sCAT,sKIC,sPUN,sSPE,sSTR,sAGI,sSTA,sTC,sEXP) values(?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?)", Form1.db.dbconnection) With {.CommandTimeout = 20}
                     insertcmd.Parameters.AddWithValue("@pos_desc_s", p(0))
                     insertcmd.Parameters.AddWithValue("@pos_desc", p(1))
                     insertcmd.Parameters.AddWithValue("@linetype", CInt(p(2)))
@@ -148,14 +148,14 @@ Module database
             For Each style As KeyValuePair(Of String, Control) In styles
                 Dim box As CheckBox = TryCast(style.Value, CheckBox)
                 Dim value As String = If(box Is Nothing, If(style.Key.StartsWith("font_"), style.Value.ForeColor, If(style.Key.StartsWith("table_"), SystemColors.Window, style.Value.BackColor)).ToArgb.ToString, If(box.Checked, "1", "0"))
-                Dim findcmd As New OleDbCommand("select colorcode from styles where stylename=?", Form1.db.DBCMD) With {.CommandTimeout = 20}
+                Dim findcmd As New OleDbCommand("select colorcode from styles where stylename=?", Form1.db.dbconnection) With {.CommandTimeout = 20}
                 findcmd.Parameters.AddWithValue("@stylename", style.Key)
                 Dim mysr As OleDbDataReader = findcmd.ExecuteReader(CommandBehavior.Default)
                 Dim found As Boolean = mysr.Read
                 If found Then value = mysr.Item("colorcode").ToString
                 mysr.Close()
                 If Not found Then
-                    Dim insertcmd As New OleDbCommand("insert into styles (stylename,colorcode) values(?,?)", Form1.db.DBCMD) With {.CommandTimeout = 20}
+                    Dim insertcmd As New OleDbCommand("insert into styles (stylename,colorcode) values(?,?)", Form1.db.dbconnection) With {.CommandTimeout = 20}
                     insertcmd.Parameters.AddWithValue("@stylename", style.Key)
                     insertcmd.Parameters.AddWithValue("@colorcode", value)
                     insertcmd.ExecuteNonQuery()

@@ -135,7 +135,7 @@ Public Class export
                 Dim keeprtz As String = ""
                 ' Only the newest snapshot is exported. An empty result leaves keeprtz empty and
                 ' aborts below.
-                Dim rsql As OleDb.OleDbCommand = New OleDb.OleDbCommand("select top 1 store_date from rosterrefresh order by store_date desc", Form1.db.DBCMD)
+                Dim rsql As OleDb.OleDbCommand = New OleDb.OleDbCommand("select top 1 store_date from rosterrefresh order by store_date desc", Form1.db.dbconnection)
                 rsql.CommandTimeout = 20
                 Dim rsqlds As OleDb.OleDbDataReader = rsql.ExecuteReader(CommandBehavior.Default)
                 If rsqlds.HasRows Then
@@ -174,7 +174,7 @@ Public Class export
 
                 ' The date is put inline, so single quotes are doubled. Because of the left join,
                 ' players without a plannedPos row get an empty planPosb.
-                Dim rsqluc As OleDb.OleDbCommand = New OleDb.OleDbCommand("select *,b.planPos as planPosb from roster as a left join plannedPos as b on a.giid=b.pp_giid where storedate='" + keeprtz.Replace("'", "''") + "' order by natPos, name", Form1.db.DBCMD)
+                Dim rsqluc As OleDb.OleDbCommand = New OleDb.OleDbCommand("select *,b.planPos as planPosb from roster as a left join plannedPos as b on a.giid=b.pp_giid where storedate='" + keeprtz.Replace("'", "''") + "' order by natPos, name", Form1.db.dbconnection)
                 rsqluc.CommandTimeout = 20
                 rsqldsuc = rsqluc.ExecuteReader(CommandBehavior.Default)
                 If rsqldsuc.HasRows Then
@@ -235,7 +235,7 @@ Public Class export
                 o.AppendLine(tline)
                 tline = ""
 
-                Dim rsqluc As OleDb.OleDbCommand = New OleDb.OleDbCommand("select * from weights order by linetype, pos_desc_s", Form1.db.DBCMD)
+                Dim rsqluc As OleDb.OleDbCommand = New OleDb.OleDbCommand("select * from weights order by linetype, pos_desc_s", Form1.db.dbconnection)
                 rsqluc.CommandTimeout = 20
                 rsqldsuc = rsqluc.ExecuteReader(CommandBehavior.Default)
                 If rsqldsuc.HasRows Then

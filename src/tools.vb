@@ -158,7 +158,7 @@ Module tools
     Public Function need_to_send_weights() As Boolean
         need_to_send_weights = False
         Try
-            Dim mysr As OleDb.OleDbDataReader = (New OleDbCommand("select top 1 * from changedweight", Form1.db.DBCMD) With {
+            Dim mysr As OleDb.OleDbDataReader = (New OleDbCommand("select top 1 * from changedweight", Form1.db.dbconnection) With {
                 .CommandTimeout = 20}).ExecuteReader(CommandBehavior.SingleRow)
             If mysr.HasRows Then
                 While mysr.Read
@@ -183,7 +183,7 @@ Module tools
     Public Sub getplayervalues(ByRef thisplayer As RZAplayer, ByRef natpos As String, ByVal storedate As String)
         Dim mysr As OleDb.OleDbDataReader = Nothing
         Try
-            Dim mycmd As New OleDbCommand("select * from roster where giid=? and storedate=?", Form1.db.DBCMD) With {
+            Dim mycmd As New OleDbCommand("select * from roster where giid=? and storedate=?", Form1.db.dbconnection) With {
                 .CommandTimeout = 20}
             mycmd.Parameters.AddWithValue("@giid", thisplayer.id)
             ' A Nothing storedate is sent as an empty string, so the parameter always has a value.
@@ -240,7 +240,7 @@ Module tools
     ''' </summary>
     Public Sub getplayervalues_tr(ByRef thisplayer As RZAplayer, ByRef natpos As String, ByVal storedate As String)
         Try
-            Dim mycmd As New OleDbCommand("select * from roster where giid=? and storedate=?", Form1.db.DBCMD) With {
+            Dim mycmd As New OleDbCommand("select * from roster where giid=? and storedate=?", Form1.db.dbconnection) With {
                 .CommandTimeout = 20}
             mycmd.Parameters.AddWithValue("@giid", thisplayer.id)
             mycmd.Parameters.AddWithValue("@storedate", If(storedate, ""))
@@ -290,7 +290,7 @@ Module tools
         Dim res As New GI_staff
         Dim mysr As OleDb.OleDbDataReader = Nothing
         Try
-            mysr = (New OleDbCommand("select * from staff", Form1.db.DBCMD) With {
+            mysr = (New OleDbCommand("select * from staff", Form1.db.dbconnection) With {
                 .CommandTimeout = 20}).ExecuteReader(CommandBehavior.Default)
             If mysr.HasRows Then
                 While mysr.Read
@@ -369,7 +369,7 @@ Module tools
             Form1.displayfilter(19).skillshort = "KR"
             Form1.displayfilter(20).skillshort = "STCB"
 
-            mysr = (New OleDbCommand("select * from weights", Form1.db.DBCMD) With {
+            mysr = (New OleDbCommand("select * from weights", Form1.db.dbconnection) With {
                 .CommandTimeout = 20}).ExecuteReader(CommandBehavior.Default)
             If mysr.HasRows Then
                 While mysr.Read
