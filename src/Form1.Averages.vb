@@ -19,14 +19,14 @@ Partial Public Class Form1
             grid_average.Visible = False
 
             refreshstop = True
-            Dim login As String = ""
+            Dim storedate As String = ""
 
             ' TOP 1 with descending order returns only the newest snapshot date. If rosterrefresh
-            ' is empty, login stays "" when it is converted.
+            ' is empty, storedate stays "" when it is converted.
             Dim dbr As OleDbDataReader = New OleDbCommand("select top 1 store_date from rosterrefresh order by store_date desc", db.dbconnection) With {.CommandTimeout = 20}.ExecuteReader(CommandBehavior.Default)
             If (dbr.HasRows) Then
                 While (dbr.Read())
-                    login = dbr("store_date").ToString()
+                    storedate = dbr("store_date").ToString()
                 End While
             End If
             dbr.Close()
@@ -34,43 +34,43 @@ Partial Public Class Form1
 
             ' Only roster rows whose storedate equals this converted value are averaged, because
             ' the query below compares by equality.
-            login = tools.storedate_todb(login)
+            storedate = tools.storedate_todb(storedate)
 
             Dim dataset As DataSet = New DataSet("newDataSet")
             Dim datatable As DataTable = New DataTable("KOSTEN")
 
-            Dim column_r1 = New DataColumn("RAT", GetType(Decimal))
-            Dim column_a1 = New DataColumn("Age", GetType(Decimal))
-            Dim column_p1 = New DataColumn("POS", GetType(Decimal))
-            Dim column_v1 = New DataColumn("VIS", GetType(Decimal))
-            Dim column_i1 = New DataColumn("INT", GetType(Decimal))
-            Dim column_f1 = New DataColumn("FOO", GetType(Decimal))
-            Dim column_c1 = New DataColumn("CAR", GetType(Decimal))
-            Dim column_t1 = New DataColumn("TAC", GetType(Decimal))
-            Dim column_b1 = New DataColumn("BLO", GetType(Decimal))
-            Dim column_p2 = New DataColumn("PAS", GetType(Decimal))
-            Dim column_c2 = New DataColumn("CAT", GetType(Decimal))
-            Dim column_k1 = New DataColumn("KIC", GetType(Decimal))
-            Dim column_p3 = New DataColumn("PUN", GetType(Decimal))
-            Dim column_s1 = New DataColumn("SPE", GetType(Decimal))
-            Dim column_s2 = New DataColumn("STR", GetType(Decimal))
-            Dim column_a2 = New DataColumn("AGI", GetType(Decimal))
-            Dim column_p4 = New DataColumn("PC%", GetType(Decimal))
-            Dim column_t2 = New DataColumn("TAL", GetType(Decimal))
-            Dim column_e1 = New DataColumn("EXP", GetType(Decimal))
-            Dim column_t3 = New DataColumn("TC%", GetType(Decimal))
-            Dim column_t4 = New DataColumn("TW", GetType(Decimal))
-            Dim column_m1 = New DataColumn("MOR%", GetType(Decimal))
+            Dim ratColumn = New DataColumn("RAT", GetType(Decimal))
+            Dim ageColumn = New DataColumn("Age", GetType(Decimal))
+            Dim posColumn = New DataColumn("POS", GetType(Decimal))
+            Dim visColumn = New DataColumn("VIS", GetType(Decimal))
+            Dim intColumn = New DataColumn("INT", GetType(Decimal))
+            Dim fooColumn = New DataColumn("FOO", GetType(Decimal))
+            Dim carColumn = New DataColumn("CAR", GetType(Decimal))
+            Dim tacColumn = New DataColumn("TAC", GetType(Decimal))
+            Dim bloColumn = New DataColumn("BLO", GetType(Decimal))
+            Dim pasColumn = New DataColumn("PAS", GetType(Decimal))
+            Dim catColumn = New DataColumn("CAT", GetType(Decimal))
+            Dim kicColumn = New DataColumn("KIC", GetType(Decimal))
+            Dim punColumn = New DataColumn("PUN", GetType(Decimal))
+            Dim speColumn = New DataColumn("SPE", GetType(Decimal))
+            Dim strColumn = New DataColumn("STR", GetType(Decimal))
+            Dim agiColumn = New DataColumn("AGI", GetType(Decimal))
+            Dim pcColumn = New DataColumn("PC%", GetType(Decimal))
+            Dim talColumn = New DataColumn("TAL", GetType(Decimal))
+            Dim expColumn = New DataColumn("EXP", GetType(Decimal))
+            Dim tcColumn = New DataColumn("TC%", GetType(Decimal))
+            Dim twColumn = New DataColumn("TW", GetType(Decimal))
+            Dim moralColumn = New DataColumn("MOR%", GetType(Decimal))
 
-            Dim column_w1 = New DataColumn("Wage", GetType(Decimal))
-            Dim column_w3 = New DataColumn("Est.Wage", GetType(Decimal))
-            Dim column_w5 = New DataColumn("Wage Sum", GetType(Decimal))
-            Dim column_w7 = New DataColumn("Est.Wage Sum", GetType(Decimal))
+            Dim wageColumn = New DataColumn("Wage", GetType(Decimal))
+            Dim estwageColumn = New DataColumn("Est.Wage", GetType(Decimal))
+            Dim wagesumColumn = New DataColumn("Wage Sum", GetType(Decimal))
+            Dim estwagesumColumn = New DataColumn("Est.Wage Sum", GetType(Decimal))
 
 
             ' This order is the grid's column order. Stored widths are applied by index, so
             ' reordering or inserting columns moves saved widths onto other columns.
-            datatable.Columns.AddRange(New DataColumn() {column_r1, column_a1, column_p1, column_v1, column_i1, column_f1, column_c1, column_t1, column_b1, column_p2, column_c2, column_k1, column_p3, column_s1, column_s2, column_a2, column_p4, column_t2, column_e1, column_t3, column_t4, column_m1, column_w1, column_w3, column_w5, column_w7})
+            datatable.Columns.AddRange(New DataColumn() {ratColumn, ageColumn, posColumn, visColumn, intColumn, fooColumn, carColumn, tacColumn, bloColumn, pasColumn, catColumn, kicColumn, punColumn, speColumn, strColumn, agiColumn, pcColumn, talColumn, expColumn, tcColumn, twColumn, moralColumn, wageColumn, estwageColumn, wagesumColumn, estwagesumColumn})
 
             dataset.Tables.Add(datatable)
             Dim row As DataRow
@@ -115,7 +115,7 @@ Partial Public Class Form1
             Dim cmd As OleDbCommand = New OleDbCommand(cmdt, db.dbconnection) With {.CommandTimeout = 20}
             ' OleDb binds ? placeholders by position, so this parameter name is not used for
             ' matching. The query has a single placeholder.
-            cmd.Parameters.AddWithValue("@storedate", login)
+            cmd.Parameters.AddWithValue("@storedate", storedate)
             rd = cmd.ExecuteReader(CommandBehavior.Default)
             If (rd.HasRows) Then
                 While (rd.Read())
@@ -262,7 +262,7 @@ Partial Public Class Form1
             End If
 
 
-            status("grid_average (" & login & ") loaded")
+            status("grid_average (" & storedate & ") loaded")
             grid_storeresize = True
             needrostereload = False
             grid_average.Visible = True
@@ -298,52 +298,52 @@ Partial Public Class Form1
 
             ' The catch sets it back to False if this load throws.
             refreshstop = True
-            Dim login As String = ""
+            Dim storedate As String = ""
 
             Dim dbr As OleDbDataReader = New OleDbCommand("select top 1 store_date from rosterrefresh order by store_date desc", db.dbconnection) With {.CommandTimeout = 20}.ExecuteReader(CommandBehavior.Default)
             If (dbr.HasRows) Then
                 While (dbr.Read())
-                    login = dbr("store_date").ToString()
+                    storedate = dbr("store_date").ToString()
                 End While
             End If
             dbr.Close()
             dbr = Nothing
 
-            login = tools.storedate_todb(login)
+            storedate = tools.storedate_todb(storedate)
 
             Dim dataset As DataSet = New DataSet("newDataSet")
             Dim datatable As DataTable = New DataTable("KOSTEN")
 
-            Dim column_r1 = New DataColumn("RAT", GetType(Decimal))
-            Dim column_a1 = New DataColumn("Age", GetType(Decimal))
-            Dim column_p1 = New DataColumn("POS", GetType(Decimal))
-            Dim column_v1 = New DataColumn("VIS", GetType(Decimal))
-            Dim column_i1 = New DataColumn("INT", GetType(Decimal))
-            Dim column_f1 = New DataColumn("FOO", GetType(Decimal))
-            Dim column_c1 = New DataColumn("CAR", GetType(Decimal))
-            Dim column_t1 = New DataColumn("TAC", GetType(Decimal))
-            Dim column_b1 = New DataColumn("BLO", GetType(Decimal))
-            Dim column_p2 = New DataColumn("PAS", GetType(Decimal))
-            Dim column_c2 = New DataColumn("CAT", GetType(Decimal))
-            Dim column_k1 = New DataColumn("KIC", GetType(Decimal))
-            Dim column_p3 = New DataColumn("PUN", GetType(Decimal))
-            Dim column_s1 = New DataColumn("SPE", GetType(Decimal))
-            Dim column_s2 = New DataColumn("STR", GetType(Decimal))
-            Dim column_a2 = New DataColumn("AGI", GetType(Decimal))
-            Dim column_p4 = New DataColumn("PC%", GetType(Decimal))
-            Dim column_t2 = New DataColumn("TAL", GetType(Decimal))
-            Dim column_e1 = New DataColumn("EXP", GetType(Decimal))
-            Dim column_t3 = New DataColumn("TC%", GetType(Decimal))
-            Dim column_t4 = New DataColumn("TW", GetType(Decimal))
-            Dim column_m1 = New DataColumn("MOR%", GetType(Decimal))
+            Dim ratColumn = New DataColumn("RAT", GetType(Decimal))
+            Dim ageColumn = New DataColumn("Age", GetType(Decimal))
+            Dim posColumn = New DataColumn("POS", GetType(Decimal))
+            Dim visColumn = New DataColumn("VIS", GetType(Decimal))
+            Dim intColumn = New DataColumn("INT", GetType(Decimal))
+            Dim fooColumn = New DataColumn("FOO", GetType(Decimal))
+            Dim carColumn = New DataColumn("CAR", GetType(Decimal))
+            Dim tacColumn = New DataColumn("TAC", GetType(Decimal))
+            Dim bloColumn = New DataColumn("BLO", GetType(Decimal))
+            Dim pasColumn = New DataColumn("PAS", GetType(Decimal))
+            Dim catColumn = New DataColumn("CAT", GetType(Decimal))
+            Dim kicColumn = New DataColumn("KIC", GetType(Decimal))
+            Dim punColumn = New DataColumn("PUN", GetType(Decimal))
+            Dim speColumn = New DataColumn("SPE", GetType(Decimal))
+            Dim strColumn = New DataColumn("STR", GetType(Decimal))
+            Dim agiColumn = New DataColumn("AGI", GetType(Decimal))
+            Dim pcColumn = New DataColumn("PC%", GetType(Decimal))
+            Dim talColumn = New DataColumn("TAL", GetType(Decimal))
+            Dim expColumn = New DataColumn("EXP", GetType(Decimal))
+            Dim tcColumn = New DataColumn("TC%", GetType(Decimal))
+            Dim twColumn = New DataColumn("TW", GetType(Decimal))
+            Dim moralColumn = New DataColumn("MOR%", GetType(Decimal))
 
-            Dim column_w1 = New DataColumn("Wage", GetType(Decimal))
-            Dim column_w3 = New DataColumn("Est.Wage", GetType(Decimal))
-            Dim column_w5 = New DataColumn("Wage Sum", GetType(Decimal))
-            Dim column_w7 = New DataColumn("Est.Wage Sum", GetType(Decimal))
+            Dim wageColumn = New DataColumn("Wage", GetType(Decimal))
+            Dim estwageColumn = New DataColumn("Est.Wage", GetType(Decimal))
+            Dim wagesumColumn = New DataColumn("Wage Sum", GetType(Decimal))
+            Dim estwagesumColumn = New DataColumn("Est.Wage Sum", GetType(Decimal))
 
 
-            datatable.Columns.AddRange(New DataColumn() {column_r1, column_a1, column_p1, column_v1, column_i1, column_f1, column_c1, column_t1, column_b1, column_p2, column_c2, column_k1, column_p3, column_s1, column_s2, column_a2, column_p4, column_t2, column_e1, column_t3, column_t4, column_m1, column_w1, column_w3, column_w5, column_w7})
+            datatable.Columns.AddRange(New DataColumn() {ratColumn, ageColumn, posColumn, visColumn, intColumn, fooColumn, carColumn, tacColumn, bloColumn, pasColumn, catColumn, kicColumn, punColumn, speColumn, strColumn, agiColumn, pcColumn, talColumn, expColumn, tcColumn, twColumn, moralColumn, wageColumn, estwageColumn, wagesumColumn, estwagesumColumn})
 
             dataset.Tables.Add(datatable)
             Dim row As DataRow
@@ -381,7 +381,7 @@ Partial Public Class Form1
             ' the averages are NULL.
             cmdt = cmdt & "AVG(sk_TAL) as sk_TAL,AVG(sk_EXP) as sk_EXP,AVG(sk_TC) as sk_TC,AVG(sk_TW) as sk_TW,AVG(sk_MOR) as sk_MOR,AVG(wwage) as wwage,SUM(wwage) as wwagesum,AVG(estwage) as estwage,SUM(estwage) as estwagesum from roster where academy=1 " & posstr & retstr & " and storedate=?"
             Dim cmd As OleDbCommand = New OleDbCommand(cmdt, db.dbconnection) With {.CommandTimeout = 20}
-            cmd.Parameters.AddWithValue("@storedate", login)
+            cmd.Parameters.AddWithValue("@storedate", storedate)
             rd = cmd.ExecuteReader(CommandBehavior.Default)
             If (rd.HasRows) Then
                 While (rd.Read())
@@ -512,7 +512,7 @@ Partial Public Class Form1
             End If
 
 
-            status("grid_average_ya (" & login & ") loaded")
+            status("grid_average_ya (" & storedate & ") loaded")
             grid_storeresize = True
             needrostereload = False
             grid_average_ya.Visible = True

@@ -41,9 +41,9 @@ Partial Public Class Form1
                     roster_tr.Rows(i).Cells("speed cap").Style.ForeColor = lbl_skillcap.BackColor
                     roster_tr.Rows(i).Cells("SPE").Style.BackColor = lbl_bgskillcap.BackColor
                     roster_tr.Rows(i).Cells("SPE").Style.ForeColor = lbl_skillcap.BackColor
-                    Dim newFontRGB As Font = New Font(roster_tr.Font,
+                    Dim boldfont As Font = New Font(roster_tr.Font,
                         FontStyle.Bold)
-                    roster_tr.Item("SPE", i).Style.Font = newFontRGB
+                    roster_tr.Item("SPE", i).Style.Font = boldfont
                     roster_tr.Rows(i).Cells("SPE").ToolTipText = "player reached speed cap"
                 End If
                 If roster_tr.Rows(i).Cells("strength cap").FormattedValue.ToString = "X" Then
@@ -51,9 +51,9 @@ Partial Public Class Form1
                     roster_tr.Rows(i).Cells("strength cap").Style.ForeColor = lbl_skillcap.BackColor
                     roster_tr.Rows(i).Cells("STR").Style.BackColor = lbl_bgskillcap.BackColor
                     roster_tr.Rows(i).Cells("STR").Style.ForeColor = lbl_skillcap.BackColor
-                    Dim newFontRGB As Font = New Font(roster_tr.Font,
+                    Dim boldfont As Font = New Font(roster_tr.Font,
                         FontStyle.Bold)
-                    roster_tr.Item("STR", i).Style.Font = newFontRGB
+                    roster_tr.Item("STR", i).Style.Font = boldfont
                     roster_tr.Rows(i).Cells("STR").ToolTipText = "player reached strength cap"
                 End If
                 If roster_tr.Rows(i).Cells("agility cap").FormattedValue.ToString = "X" Then
@@ -61,9 +61,9 @@ Partial Public Class Form1
                     roster_tr.Rows(i).Cells("agility cap").Style.ForeColor = lbl_skillcap.BackColor
                     roster_tr.Rows(i).Cells("AGI").Style.BackColor = lbl_bgskillcap.BackColor
                     roster_tr.Rows(i).Cells("AGI").Style.ForeColor = lbl_skillcap.BackColor
-                    Dim newFontRGB As Font = New Font(roster_tr.Font,
+                    Dim boldfont As Font = New Font(roster_tr.Font,
                         FontStyle.Bold)
-                    roster_tr.Item("AGI", i).Style.Font = newFontRGB
+                    roster_tr.Item("AGI", i).Style.Font = boldfont
                     roster_tr.Rows(i).Cells("AGI").ToolTipText = "player reached agility cap"
                 End If
 
@@ -311,28 +311,28 @@ Partial Public Class Form1
         refreshstop = True
 
         Try
-            Dim peerreader As OleDb.OleDbDataReader
-            Dim newOleDbCommand As OleDb.OleDbCommand
-            newOleDbCommand = New OleDb.OleDbCommand("select store_date from rosterrefresh order by store_date desc", db.dbconnection)
-            newOleDbCommand.CommandTimeout = 20
-            peerreader = newOleDbCommand.ExecuteReader(CommandBehavior.Default)
+            Dim datereader As OleDb.OleDbDataReader
+            Dim datecommand As OleDb.OleDbCommand
+            datecommand = New OleDb.OleDbCommand("select store_date from rosterrefresh order by store_date desc", db.dbconnection)
+            datecommand.CommandTimeout = 20
+            datereader = datecommand.ExecuteReader(CommandBehavior.Default)
             cmb_storedate.Items.Clear()
             cmb_comparedate.Items.Clear()
 
-            If peerreader.HasRows Then
-                Do While peerreader.Read = True
-                    cmb_storedate.Items.Add(tools.storedate_tohuman(peerreader("store_date").ToString))
+            If datereader.HasRows Then
+                Do While datereader.Read = True
+                    cmb_storedate.Items.Add(tools.storedate_tohuman(datereader("store_date").ToString))
                     ' A date is kept only when its human-readable form sorts below showdate as a
                     ' string, so the compare list holds older snapshots. Rows come newest first,
                     ' so Items(0) is the most recent of them.
-                    If showdate > tools.storedate_tohuman(peerreader("store_date").ToString) Then
-                        cmb_comparedate.Items.Add(tools.storedate_tohuman(peerreader("store_date").ToString))
+                    If showdate > tools.storedate_tohuman(datereader("store_date").ToString) Then
+                        cmb_comparedate.Items.Add(tools.storedate_tohuman(datereader("store_date").ToString))
                     End If
 
                 Loop
             End If
-            peerreader.Close()
-            peerreader = Nothing
+            datereader.Close()
+            datereader = Nothing
             cmb_storedate.Text = showdate
             If comparedate.Length = 0 Then
                 ' With no older snapshot the compare list is empty and Items(0) throws. The Catch
@@ -357,24 +357,24 @@ Partial Public Class Form1
         refreshstop = True
 
         Try
-            Dim peerreader As OleDb.OleDbDataReader
-            Dim newOleDbCommand As OleDb.OleDbCommand
-            newOleDbCommand = New OleDb.OleDbCommand("select store_date from rosterrefresh order by store_date desc", db.dbconnection)
-            newOleDbCommand.CommandTimeout = 20
-            peerreader = newOleDbCommand.ExecuteReader(CommandBehavior.Default)
+            Dim datereader As OleDb.OleDbDataReader
+            Dim datecommand As OleDb.OleDbCommand
+            datecommand = New OleDb.OleDbCommand("select store_date from rosterrefresh order by store_date desc", db.dbconnection)
+            datecommand.CommandTimeout = 20
+            datereader = datecommand.ExecuteReader(CommandBehavior.Default)
             cmb_storedate_tr.Items.Clear()
             cmb_comparedate_tr.Items.Clear()
 
-            If peerreader.HasRows Then
-                Do While peerreader.Read = True
-                    cmb_storedate_tr.Items.Add(tools.storedate_tohuman(peerreader("store_date").ToString))
-                    If showdate > tools.storedate_tohuman(peerreader("store_date").ToString) Then
-                        cmb_comparedate_tr.Items.Add(tools.storedate_tohuman(peerreader("store_date").ToString))
+            If datereader.HasRows Then
+                Do While datereader.Read = True
+                    cmb_storedate_tr.Items.Add(tools.storedate_tohuman(datereader("store_date").ToString))
+                    If showdate > tools.storedate_tohuman(datereader("store_date").ToString) Then
+                        cmb_comparedate_tr.Items.Add(tools.storedate_tohuman(datereader("store_date").ToString))
                     End If
                 Loop
             End If
-            peerreader.Close()
-            peerreader = Nothing
+            datereader.Close()
+            datereader = Nothing
             cmb_storedate_tr.Text = showdate
             If comparedate.Length = 0 Then
                 cmb_comparedate_tr.Text = cmb_comparedate_tr.Items(0).ToString
@@ -537,7 +537,7 @@ Partial Public Class Form1
     ''' that are fully built.
     ''' </summary>
     Private Sub loadstadium()
-        Dim RRR As OleDb.OleDbDataReader = Nothing
+        Dim stadiumreader As OleDb.OleDbDataReader = Nothing
         Try
             bp("load stadium data")
             grp_stadium.Visible = True
@@ -561,37 +561,37 @@ Partial Public Class Form1
             ' the last one read wins; if none match, the prices stay 0 and every Income is 0.
             stadiumCommand = New OleDb.OleDbCommand("select * from stadium where s_order=5", db.dbconnection)
             stadiumCommand.CommandTimeout = 20
-            RRR = stadiumCommand.ExecuteReader(CommandBehavior.Default)
-            If RRR.HasRows Then
-                Do While RRR.Read = True
-                    seatprice = Convert.ToInt32(RRR("s_seat"))
-                    execprice = Convert.ToInt32(RRR("s_exec"))
-                    vipprice = Convert.ToInt32(RRR("s_vip"))
+            stadiumreader = stadiumCommand.ExecuteReader(CommandBehavior.Default)
+            If stadiumreader.HasRows Then
+                Do While stadiumreader.Read = True
+                    seatprice = Convert.ToInt32(stadiumreader("s_seat"))
+                    execprice = Convert.ToInt32(stadiumreader("s_exec"))
+                    vipprice = Convert.ToInt32(stadiumreader("s_vip"))
                     Application.DoEvents()
                 Loop
             End If
-            RRR.Close()
-            RRR = Nothing
+            stadiumreader.Close()
+            stadiumreader = Nothing
             ' Rows below 5 are the stands, listed in s_order order.
             stadiumCommand = New OleDb.OleDbCommand("select * from stadium where s_order < 5 order by s_order", db.dbconnection)
             stadiumCommand.CommandTimeout = 20
-            RRR = stadiumCommand.ExecuteReader(CommandBehavior.Default)
-            If RRR.HasRows Then
-                Do While RRR.Read = True
+            stadiumreader = stadiumCommand.ExecuteReader(CommandBehavior.Default)
+            If stadiumreader.HasRows Then
+                Do While stadiumreader.Read = True
                     adr = dtb.NewRow
-                    adr("Stand") = RRR("s_side").ToString
-                    adr("Seat") = RRR("s_seat").ToString
-                    adr("Exec") = RRR("s_exec").ToString
-                    adr("VIP") = RRR("s_vip").ToString
+                    adr("Stand") = stadiumreader("s_side").ToString
+                    adr("Seat") = stadiumreader("s_seat").ToString
+                    adr("Exec") = stadiumreader("s_exec").ToString
+                    adr("VIP") = stadiumreader("s_vip").ToString
                     ' Each kind of place is multiplied by its price and the three are summed. For
                     ' example, 10000 seats at 5, 500 exec at 20 and 50 VIP at 100 give 50000 +
                     ' 10000 + 5000 = 65000. The arithmetic is Integer, so a total past
                     ' Int32.MaxValue throws and the whole load is reported as failed.
-                    adr("Income") = CInt(RRR("s_seat").ToString) * seatprice + CInt(RRR("s_exec").ToString) * execprice + CInt(RRR("s_VIP").ToString) * vipprice
+                    adr("Income") = CInt(stadiumreader("s_seat").ToString) * seatprice + CInt(stadiumreader("s_exec").ToString) * execprice + CInt(stadiumreader("s_VIP").ToString) * vipprice
 
                     ' Only these four side names get a description; any other s_side leaves
                     ' Description empty.
-                    Select Case RRR("s_side").ToString
+                    Select Case stadiumreader("s_side").ToString
                         Case "north"
                             adr("Description") = "main"
                         Case "west"
@@ -607,8 +607,8 @@ Partial Public Class Form1
 
                 Loop
             End If
-            RRR.Close()
-            RRR = Nothing
+            stadiumreader.Close()
+            stadiumreader = Nothing
             g_stadium.DataSource = dtb
             g_stadium.DataBindings.Clear()
 
@@ -622,7 +622,7 @@ Partial Public Class Form1
             color_stadium()
             status("stadium data loaded")
         Catch ex As Exception
-            If RRR IsNot Nothing Then RRR.Close()
+            If stadiumreader IsNot Nothing Then stadiumreader.Close()
             status("failed loading stadium data with " & ex.Message)
         End Try
         bp("")

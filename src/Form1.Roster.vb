@@ -86,14 +86,14 @@ Partial Public Class Form1
             Dim ds As DataSet = New DataSet("newDataSet") ' Create something to hold our tables
             Dim dt As DataTable = New DataTable("KOSTEN")
             Dim idColumn As DataColumn = New DataColumn("ID", GetType(Integer))
-            Dim teamnameColumn As DataColumn = New DataColumn("Name")
+            Dim nameColumn As DataColumn = New DataColumn("Name")
             Dim natposColumn As DataColumn = New DataColumn("natPos")
             Dim yaColumn As DataColumn = New DataColumn("YA")
             Dim contractColumn As DataColumn = New DataColumn("Contract")
             Dim contractfranchiseColumn As DataColumn = New DataColumn("Franchisecontract")
             Dim ratColumn As DataColumn = New DataColumn("RAT", GetType(Decimal))
-            Dim planposceluncColumn As DataColumn = New DataColumn("planPosh")
-            Dim planmodeceluncColumn As DataColumn = New DataColumn("planModeh")
+            Dim planposhColumn As DataColumn = New DataColumn("planPosh")
+            Dim planmodehColumn As DataColumn = New DataColumn("planModeh")
             Dim ageColumn As DataColumn = New DataColumn("Age", GetType(Integer))
             Dim posColumn As DataColumn = New DataColumn("POS", GetType(Decimal))
             Dim visColumn As DataColumn = New DataColumn("VIS", GetType(Decimal))
@@ -120,13 +120,13 @@ Partial Public Class Form1
             Dim estwageperColumn As DataColumn = New DataColumn("Est.Wage%", GetType(Integer))
             Dim injColumn As DataColumn = New DataColumn("INJ", GetType(Integer))
             Dim retireColumn As DataColumn = New DataColumn("retire")
-            Dim spedcapColumn As DataColumn = New DataColumn("speed cap")
+            Dim specapColumn As DataColumn = New DataColumn("speed cap")
             Dim strcapColumn As DataColumn = New DataColumn("strength cap")
             Dim agicapColumn As DataColumn = New DataColumn("agility cap")
             Dim positionchangeColumn As DataColumn = New DataColumn("Pos.Change")
 
             ' This order sets the grid's column order, which the saved widths below rely on.
-            dt.Columns.AddRange(New DataColumn() {idColumn, teamnameColumn, natposColumn, yaColumn, contractColumn, contractfranchiseColumn, ratColumn, planposceluncColumn, planmodeceluncColumn, ageColumn, posColumn, visColumn, intColumn, fooColumn, carColumn, tacColumn, bloColumn, pasColumn, catColumn, kicColumn, punColumn, speColumn, strColumn, agiColumn, pcColumn, talColumn, expColumn, tcColumn, moralColumn, twColumn, wageColumn, estwageColumn, estwageperColumn, injColumn, retireColumn, spedcapColumn, strcapColumn, agicapColumn, positionchangeColumn})
+            dt.Columns.AddRange(New DataColumn() {idColumn, nameColumn, natposColumn, yaColumn, contractColumn, contractfranchiseColumn, ratColumn, planposhColumn, planmodehColumn, ageColumn, posColumn, visColumn, intColumn, fooColumn, carColumn, tacColumn, bloColumn, pasColumn, catColumn, kicColumn, punColumn, speColumn, strColumn, agiColumn, pcColumn, talColumn, expColumn, tcColumn, moralColumn, twColumn, wageColumn, estwageColumn, estwageperColumn, injColumn, retireColumn, specapColumn, strcapColumn, agicapColumn, positionchangeColumn})
             ds.Tables.Add(dt)
 
             ' The join is a left join, so players without a plannedPos row still load with an
@@ -244,7 +244,7 @@ Partial Public Class Form1
             rea.Close()
             rea = Nothing
 
-            Dim rowheight As Integer = 30
+            Dim colwidth As Integer = 30
             ' Stays False while columns are built and sized, and becomes True again at the end of
             ' the load or in the Catch.
             grid_storeresize = False
@@ -349,44 +349,44 @@ Partial Public Class Form1
                 roster.Columns("Contract").Width = 20
                 roster.Columns("Franchisecontract").Width = 20
 
-                roster.Columns("RAT").Width = rowheight
+                roster.Columns("RAT").Width = colwidth
 
                 roster.Columns("planPos").Width = 50
-                roster.Columns("Age").Width = rowheight
+                roster.Columns("Age").Width = colwidth
 
-                roster.Columns("POS").Width = rowheight
-                roster.Columns("VIS").Width = rowheight
-                roster.Columns("INT").Width = rowheight
+                roster.Columns("POS").Width = colwidth
+                roster.Columns("VIS").Width = colwidth
+                roster.Columns("INT").Width = colwidth
 
-                roster.Columns("FOO").Width = rowheight
-                roster.Columns("CAR").Width = rowheight
-                roster.Columns("TAC").Width = rowheight
+                roster.Columns("FOO").Width = colwidth
+                roster.Columns("CAR").Width = colwidth
+                roster.Columns("TAC").Width = colwidth
 
-                roster.Columns("BLO").Width = rowheight
-                roster.Columns("PAS").Width = rowheight
-                roster.Columns("CAT").Width = rowheight
+                roster.Columns("BLO").Width = colwidth
+                roster.Columns("PAS").Width = colwidth
+                roster.Columns("CAT").Width = colwidth
 
-                roster.Columns("KIC").Width = rowheight
-                roster.Columns("PUN").Width = rowheight
+                roster.Columns("KIC").Width = colwidth
+                roster.Columns("PUN").Width = colwidth
 
-                roster.Columns("SPE").Width = rowheight
-                roster.Columns("STR").Width = rowheight
-                roster.Columns("AGI").Width = rowheight
+                roster.Columns("SPE").Width = colwidth
+                roster.Columns("STR").Width = colwidth
+                roster.Columns("AGI").Width = colwidth
 
-                roster.Columns("PC%").Width = rowheight
-                roster.Columns("TAL").Width = rowheight
-                roster.Columns("EXP").Width = rowheight
+                roster.Columns("PC%").Width = colwidth
+                roster.Columns("TAL").Width = colwidth
+                roster.Columns("EXP").Width = colwidth
 
-                roster.Columns("TC%").Width = rowheight
-                roster.Columns("MOR%").Width = rowheight
-                roster.Columns("TW").Width = rowheight
+                roster.Columns("TC%").Width = colwidth
+                roster.Columns("MOR%").Width = colwidth
+                roster.Columns("TW").Width = colwidth
 
                 roster.Columns("Wage").Width = 50
-                roster.Columns("retire").Width = rowheight
+                roster.Columns("retire").Width = colwidth
 
-                roster.Columns("speed cap").Width = rowheight
-                roster.Columns("strength cap").Width = rowheight
-                roster.Columns("agility cap").Width = rowheight
+                roster.Columns("speed cap").Width = colwidth
+                roster.Columns("strength cap").Width = colwidth
+                roster.Columns("agility cap").Width = colwidth
 
                 roster.Columns("Pos.Change").Width = 100
 

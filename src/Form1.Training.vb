@@ -18,9 +18,9 @@ Partial Public Class Form1
         ' An empty storedate picks the newest row of rosterrefresh. If that table is empty,
         ' storedate and remark both stay empty.
         If storedate.Length = 0 Then
-            Dim reader As New OleDbCommand("select top 1 store_date,remark from rosterrefresh order by store_date desc", db.dbconnection)
-            reader.CommandTimeout = 20
-            Dim r As OleDbDataReader = reader.ExecuteReader(CommandBehavior.Default)
+            Dim command As New OleDbCommand("select top 1 store_date,remark from rosterrefresh order by store_date desc", db.dbconnection)
+            command.CommandTimeout = 20
+            Dim r As OleDbDataReader = command.ExecuteReader(CommandBehavior.Default)
             If r.HasRows Then
                 While r.Read()
                     ' From here storedate holds the raw store_date text, which the later steps
@@ -34,12 +34,12 @@ Partial Public Class Form1
             r.Close()
             r = Nothing
         Else
-            Dim reader As New OleDbCommand("select remark from rosterrefresh where store_date = ?", db.dbconnection)
+            Dim command As New OleDbCommand("select remark from rosterrefresh where store_date = ?", db.dbconnection)
             ' OLE DB binds ? placeholders by position, not by name, so parameters must be added in
             ' placeholder order.
-            reader.Parameters.AddWithValue("@store_date", storedate_todb(storedate))
-            reader.CommandTimeout = 20
-            Dim r As OleDbDataReader = reader.ExecuteReader(CommandBehavior.Default)
+            command.Parameters.AddWithValue("@store_date", storedate_todb(storedate))
+            command.CommandTimeout = 20
+            Dim r As OleDbDataReader = command.ExecuteReader(CommandBehavior.Default)
             If r.HasRows Then
                 While r.Read()
                     ' If several rows share the date, the remark of the last row read is kept.
@@ -62,10 +62,10 @@ Partial Public Class Form1
             ' Strictly earlier and newest first, so this finds the snapshot just before storedate.
             ' For the oldest snapshot there is none, so comparedate stays empty and the comparison
             ' coloring is skipped.
-            Dim reader As New OleDbCommand("select top 1 store_date from rosterrefresh where store_date < ? order by store_date desc", db.dbconnection)
-            reader.Parameters.AddWithValue("@store_date", storedate_todb(storedate))
-            reader.CommandTimeout = 20
-            Dim r As OleDbDataReader = reader.ExecuteReader(CommandBehavior.Default)
+            Dim command As New OleDbCommand("select top 1 store_date from rosterrefresh where store_date < ? order by store_date desc", db.dbconnection)
+            command.Parameters.AddWithValue("@store_date", storedate_todb(storedate))
+            command.CommandTimeout = 20
+            Dim r As OleDbDataReader = command.ExecuteReader(CommandBehavior.Default)
             If r.HasRows Then
                 While r.Read()
                     comparedate = r.Item("store_date").ToString()
@@ -143,57 +143,57 @@ Partial Public Class Form1
 
         ' The left join keeps players without a plannedPos row. planPos is aliased as planPosb so
         ' it can be read under a name of its own next to select *.
-        Dim readerrefresh As New OleDbCommand("select *,b.planPos as planPosb from roster as a left join plannedPos as b on a.giid=b.pp_giid where storedate = ? order by natPos, name", db.dbconnection)
-        readerrefresh.Parameters.AddWithValue("@storedate", storedate)
-        readerrefresh.CommandTimeout = 20
-        Dim readerrefreshr As OleDbDataReader = readerrefresh.ExecuteReader(CommandBehavior.Default)
-        If readerrefreshr.HasRows Then
+        Dim rostercommand As New OleDbCommand("select *,b.planPos as planPosb from roster as a left join plannedPos as b on a.giid=b.pp_giid where storedate = ? order by natPos, name", db.dbconnection)
+        rostercommand.Parameters.AddWithValue("@storedate", storedate)
+        rostercommand.CommandTimeout = 20
+        Dim rosterreader As OleDbDataReader = rostercommand.ExecuteReader(CommandBehavior.Default)
+        If rosterreader.HasRows Then
             Dim rowr As DataRow
-            While readerrefreshr.Read()
+            While rosterreader.Read()
                 rowr = roster_tr_DataTable.NewRow
-                rowr.Item("ID") = readerrefreshr.Item("giid").ToString
-                rowr.Item("Name") = readerrefreshr.Item("name").ToString
-                rowr.Item("natPos") = readerrefreshr.Item("natPos").ToString
+                rowr.Item("ID") = rosterreader.Item("giid").ToString
+                rowr.Item("Name") = rosterreader.Item("name").ToString
+                rowr.Item("natPos") = rosterreader.Item("natPos").ToString
                 ' A player without a plannedPos row yields DBNull, which ToString turns into an
                 ' empty string.
-                If readerrefreshr.Item("planPosb").ToString = "" Then
+                If rosterreader.Item("planPosb").ToString = "" Then
                     rowr.Item("planPosh") = ""
                 Else
-                    rowr.Item("planPosh") = readerrefreshr.Item("planPosb").ToString
+                    rowr.Item("planPosh") = rosterreader.Item("planPosb").ToString
                 End If
-                If readerrefreshr.Item("planMode").ToString = "" Then
+                If rosterreader.Item("planMode").ToString = "" Then
                     rowr.Item("planModeh") = ""
                 Else
-                    rowr.Item("planModeh") = readerrefreshr.Item("planMode").ToString
+                    rowr.Item("planModeh") = rosterreader.Item("planMode").ToString
                 End If
-                rowr.Item("POS") = readerrefreshr.Item("tp_POS").ToString
-                rowr.Item("VIS") = readerrefreshr.Item("tp_VIS").ToString
-                rowr.Item("FOO") = readerrefreshr.Item("tp_FOO").ToString
-                rowr.Item("CAR") = readerrefreshr.Item("tp_CAR").ToString
-                rowr.Item("TAC") = readerrefreshr.Item("tp_TAC").ToString
-                rowr.Item("BLO") = readerrefreshr.Item("tp_BLO").ToString
-                rowr.Item("PAS") = readerrefreshr.Item("tp_PAS").ToString
-                rowr.Item("CAT") = readerrefreshr.Item("tp_CAT").ToString
-                rowr.Item("KIC") = readerrefreshr.Item("tp_KIC").ToString
-                rowr.Item("PUN") = readerrefreshr.Item("tp_PUN").ToString
-                rowr.Item("SPE") = readerrefreshr.Item("tp_SPE").ToString
-                rowr.Item("STR") = readerrefreshr.Item("tp_STR").ToString
-                rowr.Item("AGI") = readerrefreshr.Item("tp_AGI").ToString
-                rowr.Item("STA") = readerrefreshr.Item("tp_STA").ToString
+                rowr.Item("POS") = rosterreader.Item("tp_POS").ToString
+                rowr.Item("VIS") = rosterreader.Item("tp_VIS").ToString
+                rowr.Item("FOO") = rosterreader.Item("tp_FOO").ToString
+                rowr.Item("CAR") = rosterreader.Item("tp_CAR").ToString
+                rowr.Item("TAC") = rosterreader.Item("tp_TAC").ToString
+                rowr.Item("BLO") = rosterreader.Item("tp_BLO").ToString
+                rowr.Item("PAS") = rosterreader.Item("tp_PAS").ToString
+                rowr.Item("CAT") = rosterreader.Item("tp_CAT").ToString
+                rowr.Item("KIC") = rosterreader.Item("tp_KIC").ToString
+                rowr.Item("PUN") = rosterreader.Item("tp_PUN").ToString
+                rowr.Item("SPE") = rosterreader.Item("tp_SPE").ToString
+                rowr.Item("STR") = rosterreader.Item("tp_STR").ToString
+                rowr.Item("AGI") = rosterreader.Item("tp_AGI").ToString
+                rowr.Item("STA") = rosterreader.Item("tp_STA").ToString
                 ' Only the text "1" counts as capped; any other value, including null, shows "-".
-                If readerrefreshr.Item("spe_cap").ToString = "1" Then
+                If rosterreader.Item("spe_cap").ToString = "1" Then
                     rowr.Item("speed cap") = "X"
                 Else
                     rowr.Item("speed cap") = "-"
                 End If
 
-                If readerrefreshr.Item("str_cap").ToString = "1" Then
+                If rosterreader.Item("str_cap").ToString = "1" Then
                     rowr.Item("strength cap") = "X"
                 Else
                     rowr.Item("strength cap") = "-"
                 End If
 
-                If readerrefreshr.Item("agi_cap").ToString = "1" Then
+                If rosterreader.Item("agi_cap").ToString = "1" Then
                     rowr.Item("agility cap") = "X"
                 Else
                     rowr.Item("agility cap") = "-"
@@ -203,14 +203,14 @@ Partial Public Class Form1
                 Application.DoEvents()
 
                 roster_tr_DataTable.Rows.Add(rowr)
-                rowr.Item("Age") = readerrefreshr.Item("age").ToString
-                rowr.Item("TW") = readerrefreshr.Item("sk_TW").ToString
+                rowr.Item("Age") = rosterreader.Item("age").ToString
+                rowr.Item("TW") = rosterreader.Item("sk_TW").ToString
             End While
         End If
-        readerrefreshr.Close()
-        readerrefreshr = Nothing
+        rosterreader.Close()
+        rosterreader = Nothing
 
-        Dim gridwidth As Integer = 30
+        Dim colwidth As Integer = 30
         ' Kept False while the columns below are rebuilt and sized, and set to True only once the
         ' load is finished.
         grid_storeresize = False
@@ -313,23 +313,23 @@ Partial Public Class Form1
             roster_tr.Columns("Name").Width = 120
             roster_tr.Columns("natPos").Width = 100
             roster_tr.Columns("planPos").Width = 50
-            roster_tr.Columns("POS").Width = gridwidth
-            roster_tr.Columns("VIS").Width = gridwidth
-            roster_tr.Columns("FOO").Width = gridwidth
-            roster_tr.Columns("CAR").Width = gridwidth
-            roster_tr.Columns("TAC").Width = gridwidth
-            roster_tr.Columns("BLO").Width = gridwidth
-            roster_tr.Columns("PAS").Width = gridwidth
-            roster_tr.Columns("CAT").Width = gridwidth
-            roster_tr.Columns("KIC").Width = gridwidth
-            roster_tr.Columns("PUN").Width = gridwidth
-            roster_tr.Columns("SPE").Width = gridwidth
-            roster_tr.Columns("STR").Width = gridwidth
-            roster_tr.Columns("AGI").Width = gridwidth
-            roster_tr.Columns("STA").Width = gridwidth
-            roster_tr.Columns("speed cap").Width = gridwidth
-            roster_tr.Columns("strength cap").Width = gridwidth
-            roster_tr.Columns("agility cap").Width = gridwidth
+            roster_tr.Columns("POS").Width = colwidth
+            roster_tr.Columns("VIS").Width = colwidth
+            roster_tr.Columns("FOO").Width = colwidth
+            roster_tr.Columns("CAR").Width = colwidth
+            roster_tr.Columns("TAC").Width = colwidth
+            roster_tr.Columns("BLO").Width = colwidth
+            roster_tr.Columns("PAS").Width = colwidth
+            roster_tr.Columns("CAT").Width = colwidth
+            roster_tr.Columns("KIC").Width = colwidth
+            roster_tr.Columns("PUN").Width = colwidth
+            roster_tr.Columns("SPE").Width = colwidth
+            roster_tr.Columns("STR").Width = colwidth
+            roster_tr.Columns("AGI").Width = colwidth
+            roster_tr.Columns("STA").Width = colwidth
+            roster_tr.Columns("speed cap").Width = colwidth
+            roster_tr.Columns("strength cap").Width = colwidth
+            roster_tr.Columns("agility cap").Width = colwidth
         End If
 
         refreshstop = True
@@ -426,8 +426,8 @@ Partial Public Class Form1
                     roster.Rows(mrow).Cells("speed cap").Style.ForeColor = lbl_skillcap.BackColor
                     roster.Rows(mrow).Cells("SPE").Style.BackColor = lbl_bgskillcap.BackColor
                     roster.Rows(mrow).Cells("SPE").Style.ForeColor = lbl_skillcap.BackColor
-                    Dim cellStyle As New Font(roster.Font, FontStyle.Bold)
-                    roster.Item("SPE", mrow).Style.Font = cellStyle
+                    Dim cellfont As New Font(roster.Font, FontStyle.Bold)
+                    roster.Item("SPE", mrow).Style.Font = cellfont
                     roster.Rows(mrow).Cells("SPE").ToolTipText = "player reached speed cap"
                 End If
 
@@ -436,8 +436,8 @@ Partial Public Class Form1
                     roster.Rows(mrow).Cells("speed cap").Style.ForeColor = lbl_skillcap.BackColor
                     roster.Rows(mrow).Cells("SPE").Style.BackColor = lbl_bgskillcap.BackColor
                     roster.Rows(mrow).Cells("SPE").Style.ForeColor = lbl_skillcap.BackColor
-                    Dim cellStyle As New Font(roster.Font, FontStyle.Italic)
-                    roster.Item("SPE", mrow).Style.Font = cellStyle
+                    Dim cellfont As New Font(roster.Font, FontStyle.Italic)
+                    roster.Item("SPE", mrow).Style.Font = cellfont
                     roster.Rows(mrow).Cells("SPE").ToolTipText = "player near speed cap"
                 End If
 
@@ -446,8 +446,8 @@ Partial Public Class Form1
                     roster.Rows(mrow).Cells("strength cap").Style.ForeColor = lbl_skillcap.BackColor
                     roster.Rows(mrow).Cells("STR").Style.BackColor = lbl_bgskillcap.BackColor
                     roster.Rows(mrow).Cells("STR").Style.ForeColor = lbl_skillcap.BackColor
-                    Dim cellStyle As New Font(roster.Font, FontStyle.Bold)
-                    roster.Item("STR", mrow).Style.Font = cellStyle
+                    Dim cellfont As New Font(roster.Font, FontStyle.Bold)
+                    roster.Item("STR", mrow).Style.Font = cellfont
                     roster.Rows(mrow).Cells("STR").ToolTipText = "player reached strength cap"
                 End If
 
@@ -456,8 +456,8 @@ Partial Public Class Form1
                     roster.Rows(mrow).Cells("strength cap").Style.ForeColor = lbl_skillcap.BackColor
                     roster.Rows(mrow).Cells("STR").Style.BackColor = lbl_bgskillcap.BackColor
                     roster.Rows(mrow).Cells("STR").Style.ForeColor = lbl_skillcap.BackColor
-                    Dim cellStyle As New Font(roster.Font, FontStyle.Italic)
-                    roster.Item("STR", mrow).Style.Font = cellStyle
+                    Dim cellfont As New Font(roster.Font, FontStyle.Italic)
+                    roster.Item("STR", mrow).Style.Font = cellfont
                     roster.Rows(mrow).Cells("STR").ToolTipText = "player near strength cap"
                 End If
 
@@ -466,8 +466,8 @@ Partial Public Class Form1
                     roster.Rows(mrow).Cells("agility cap").Style.ForeColor = lbl_skillcap.BackColor
                     roster.Rows(mrow).Cells("AGI").Style.BackColor = lbl_bgskillcap.BackColor
                     roster.Rows(mrow).Cells("AGI").Style.ForeColor = lbl_skillcap.BackColor
-                    Dim cellStyle As New Font(roster.Font, FontStyle.Bold)
-                    roster.Item("AGI", mrow).Style.Font = cellStyle
+                    Dim cellfont As New Font(roster.Font, FontStyle.Bold)
+                    roster.Item("AGI", mrow).Style.Font = cellfont
                     roster.Rows(mrow).Cells("AGI").ToolTipText = "player reached agility cap"
                 End If
 
@@ -476,8 +476,8 @@ Partial Public Class Form1
                     roster.Rows(mrow).Cells("agility cap").Style.ForeColor = lbl_skillcap.BackColor
                     roster.Rows(mrow).Cells("AGI").Style.BackColor = lbl_bgskillcap.BackColor
                     roster.Rows(mrow).Cells("AGI").Style.ForeColor = lbl_skillcap.BackColor
-                    Dim cellStyle As New Font(roster.Font, FontStyle.Italic)
-                    roster.Item("AGI", mrow).Style.Font = cellStyle
+                    Dim cellfont As New Font(roster.Font, FontStyle.Italic)
+                    roster.Item("AGI", mrow).Style.Font = cellfont
                     roster.Rows(mrow).Cells("AGI").ToolTipText = "player near agility cap"
                 End If
 
@@ -504,74 +504,74 @@ Partial Public Class Form1
                 If roster.Rows(mrow).Cells("POS").FormattedValue.ToString >= cap Then
                     roster.Rows(mrow).Cells("POS").Style.BackColor = lbl_bgskillcap.BackColor
                     roster.Rows(mrow).Cells("POS").Style.ForeColor = lbl_skillcap.BackColor
-                    Dim cellStyle As New Font(roster.Font, FontStyle.Bold)
-                    roster.Item("POS", mrow).Style.Font = cellStyle
+                    Dim cellfont As New Font(roster.Font, FontStyle.Bold)
+                    roster.Item("POS", mrow).Style.Font = cellfont
                     roster.Rows(mrow).Cells("POS").ToolTipText = "player reached possible cap (limited by talent)"
                 End If
 
                 If roster.Rows(mrow).Cells("VIS").FormattedValue.ToString >= cap Then
                     roster.Rows(mrow).Cells("VIS").Style.BackColor = lbl_bgskillcap.BackColor
                     roster.Rows(mrow).Cells("VIS").Style.ForeColor = lbl_skillcap.BackColor
-                    Dim cellStyle As New Font(roster.Font, FontStyle.Bold)
-                    roster.Item("VIS", mrow).Style.Font = cellStyle
+                    Dim cellfont As New Font(roster.Font, FontStyle.Bold)
+                    roster.Item("VIS", mrow).Style.Font = cellfont
                     roster.Rows(mrow).Cells("VIS").ToolTipText = "player reached possible cap (limited by talent)"
                 End If
 
                 If roster.Rows(mrow).Cells("FOO").FormattedValue.ToString >= cap Then
                     roster.Rows(mrow).Cells("FOO").Style.BackColor = lbl_bgskillcap.BackColor
                     roster.Rows(mrow).Cells("FOO").Style.ForeColor = lbl_skillcap.BackColor
-                    Dim cellStyle As New Font(roster.Font, FontStyle.Bold)
-                    roster.Item("FOO", mrow).Style.Font = cellStyle
+                    Dim cellfont As New Font(roster.Font, FontStyle.Bold)
+                    roster.Item("FOO", mrow).Style.Font = cellfont
                     roster.Rows(mrow).Cells("FOO").ToolTipText = "player reached possible cap (limited by talent)"
                 End If
 
                 If roster.Rows(mrow).Cells("CAR").FormattedValue.ToString >= cap Then
                     roster.Rows(mrow).Cells("CAR").Style.BackColor = lbl_bgskillcap.BackColor
                     roster.Rows(mrow).Cells("CAR").Style.ForeColor = lbl_skillcap.BackColor
-                    Dim cellStyle As New Font(roster.Font, FontStyle.Bold)
-                    roster.Item("CAR", mrow).Style.Font = cellStyle
+                    Dim cellfont As New Font(roster.Font, FontStyle.Bold)
+                    roster.Item("CAR", mrow).Style.Font = cellfont
                     roster.Rows(mrow).Cells("CAR").ToolTipText = "player reached possible cap (limited by talent)"
                 End If
                 If roster.Rows(mrow).Cells("TAC").FormattedValue.ToString >= cap Then
                     roster.Rows(mrow).Cells("TAC").Style.BackColor = lbl_bgskillcap.BackColor
                     roster.Rows(mrow).Cells("TAC").Style.ForeColor = lbl_skillcap.BackColor
-                    Dim cellStyle As New Font(roster.Font, FontStyle.Bold)
-                    roster.Item("TAC", mrow).Style.Font = cellStyle
+                    Dim cellfont As New Font(roster.Font, FontStyle.Bold)
+                    roster.Item("TAC", mrow).Style.Font = cellfont
                     roster.Rows(mrow).Cells("TAC").ToolTipText = "player reached possible cap (limited by talent)"
                 End If
                 If roster.Rows(mrow).Cells("BLO").FormattedValue.ToString >= cap Then
                     roster.Rows(mrow).Cells("BLO").Style.BackColor = lbl_bgskillcap.BackColor
                     roster.Rows(mrow).Cells("BLO").Style.ForeColor = lbl_skillcap.BackColor
-                    Dim cellStyle As New Font(roster.Font, FontStyle.Bold)
-                    roster.Item("BLO", mrow).Style.Font = cellStyle
+                    Dim cellfont As New Font(roster.Font, FontStyle.Bold)
+                    roster.Item("BLO", mrow).Style.Font = cellfont
                     roster.Rows(mrow).Cells("BLO").ToolTipText = "player reached possible cap (limited by talent)"
                 End If
                 If roster.Rows(mrow).Cells("CAT").FormattedValue.ToString >= cap Then
                     roster.Rows(mrow).Cells("CAT").Style.BackColor = lbl_bgskillcap.BackColor
                     roster.Rows(mrow).Cells("CAT").Style.ForeColor = lbl_skillcap.BackColor
-                    Dim cellStyle As New Font(roster.Font, FontStyle.Bold)
-                    roster.Item("CAT", mrow).Style.Font = cellStyle
+                    Dim cellfont As New Font(roster.Font, FontStyle.Bold)
+                    roster.Item("CAT", mrow).Style.Font = cellfont
                     roster.Rows(mrow).Cells("CAT").ToolTipText = "player reached possible cap (limited by talent)"
                 End If
                 If roster.Rows(mrow).Cells("PAS").FormattedValue.ToString >= cap Then
                     roster.Rows(mrow).Cells("PAS").Style.BackColor = lbl_bgskillcap.BackColor
                     roster.Rows(mrow).Cells("PAS").Style.ForeColor = lbl_skillcap.BackColor
-                    Dim cellStyle As New Font(roster.Font, FontStyle.Bold)
-                    roster.Item("PAS", mrow).Style.Font = cellStyle
+                    Dim cellfont As New Font(roster.Font, FontStyle.Bold)
+                    roster.Item("PAS", mrow).Style.Font = cellfont
                     roster.Rows(mrow).Cells("PAS").ToolTipText = "player reached possible cap (limited by talent)"
                 End If
                 If roster.Rows(mrow).Cells("KIC").FormattedValue.ToString >= cap Then
                     roster.Rows(mrow).Cells("KIC").Style.BackColor = lbl_bgskillcap.BackColor
                     roster.Rows(mrow).Cells("KIC").Style.ForeColor = lbl_skillcap.BackColor
-                    Dim cellStyle As New Font(roster.Font, FontStyle.Bold)
-                    roster.Item("KIC", mrow).Style.Font = cellStyle
+                    Dim cellfont As New Font(roster.Font, FontStyle.Bold)
+                    roster.Item("KIC", mrow).Style.Font = cellfont
                     roster.Rows(mrow).Cells("KIC").ToolTipText = "player reached possible cap (limited by talent)"
                 End If
                 If roster.Rows(mrow).Cells("PUN").FormattedValue.ToString >= cap Then
                     roster.Rows(mrow).Cells("PUN").Style.BackColor = lbl_bgskillcap.BackColor
                     roster.Rows(mrow).Cells("PUN").Style.ForeColor = lbl_skillcap.BackColor
-                    Dim cellStyle As New Font(roster.Font, FontStyle.Bold)
-                    roster.Item("PUN", mrow).Style.Font = cellStyle
+                    Dim cellfont As New Font(roster.Font, FontStyle.Bold)
+                    roster.Item("PUN", mrow).Style.Font = cellfont
                     roster.Rows(mrow).Cells("PUN").ToolTipText = "player reached possible cap (limited by talent)"
                 End If
 
@@ -579,8 +579,8 @@ Partial Public Class Form1
                 If roster.Rows(mrow).Cells("PC%").FormattedValue.ToString >= 100 Then
                     roster.Rows(mrow).Cells("PC%").Style.BackColor = lbl_bgskillcap.BackColor
                     roster.Rows(mrow).Cells("PC%").Style.ForeColor = lbl_skillcap.BackColor
-                    Dim cellStyle As New Font(roster.Font, FontStyle.Bold)
-                    roster.Item("PC%", mrow).Style.Font = cellStyle
+                    Dim cellfont As New Font(roster.Font, FontStyle.Bold)
+                    roster.Item("PC%", mrow).Style.Font = cellfont
                     roster.Rows(mrow).Cells("PC%").ToolTipText = "player reached maximum"
                 End If
                 Application.DoEvents()

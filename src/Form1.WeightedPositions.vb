@@ -13,7 +13,7 @@ Partial Public Class Form1
     Private Sub loadweightedpositions()
         Dim weightfromDB As OleDbDataReader = Nothing
         Dim highestfromDB As OleDbDataReader = Nothing
-        Dim posckd As OleDbDataReader = Nothing
+        Dim rosterreader As OleDbDataReader = Nothing
         Try
             bp("weighted positions")
             ' The grid stays hidden while it is rebuilt. If any step below fails, it stays hidden,
@@ -203,35 +203,35 @@ Partial Public Class Form1
             Dim dset As DataSet = New DataSet("newDataSet")
             Dim dt As DataTable = New DataTable("KOSTEN")
 
-            Dim c01 As DataColumn = New DataColumn("ID", GetType(Int32))
-            Dim c0 As DataColumn = New DataColumn("Name")
-            Dim c02 As DataColumn = New DataColumn("natPos")
-            Dim c03 As DataColumn = New DataColumn("planPosh")
-            Dim c04 As DataColumn = New DataColumn("planModeh")
-            Dim c1 As DataColumn = New DataColumn("QB", GetType(System.Decimal))
-            Dim c2 As DataColumn = New DataColumn("RB", GetType(System.Decimal))
-            Dim c3 As DataColumn = New DataColumn("FB", GetType(System.Decimal))
-            Dim c4 As DataColumn = New DataColumn("WR", GetType(System.Decimal))
-            Dim c5 As DataColumn = New DataColumn("TE", GetType(System.Decimal))
-            Dim c6 As DataColumn = New DataColumn("OT", GetType(System.Decimal))
-            Dim c7 As DataColumn = New DataColumn("OG", GetType(System.Decimal))
-            Dim c8 As DataColumn = New DataColumn("OC", GetType(System.Decimal))
-            Dim c9 As DataColumn = New DataColumn("NT", GetType(System.Decimal))
-            Dim c10 As DataColumn = New DataColumn("DT", GetType(System.Decimal))
-            Dim c11 As DataColumn = New DataColumn("DE", GetType(System.Decimal))
-            Dim c12 As DataColumn = New DataColumn("MLB", GetType(System.Decimal))
-            Dim c13 As DataColumn = New DataColumn("OLB", GetType(System.Decimal))
-            Dim c14 As DataColumn = New DataColumn("CB", GetType(System.Decimal))
-            Dim c15 As DataColumn = New DataColumn("SS", GetType(System.Decimal))
-            Dim c16 As DataColumn = New DataColumn("FS", GetType(System.Decimal))
-            Dim c17 As DataColumn = New DataColumn("K", GetType(System.Decimal))
-            Dim c18 As DataColumn = New DataColumn("P", GetType(System.Decimal))
-            Dim c19 As DataColumn = New DataColumn("G", GetType(System.Decimal))
-            Dim c20 As DataColumn = New DataColumn("KR", GetType(System.Decimal))
+            Dim idColumn As DataColumn = New DataColumn("ID", GetType(Int32))
+            Dim nameColumn As DataColumn = New DataColumn("Name")
+            Dim natposColumn As DataColumn = New DataColumn("natPos")
+            Dim planposhColumn As DataColumn = New DataColumn("planPosh")
+            Dim planmodehColumn As DataColumn = New DataColumn("planModeh")
+            Dim qbColumn As DataColumn = New DataColumn("QB", GetType(System.Decimal))
+            Dim rbColumn As DataColumn = New DataColumn("RB", GetType(System.Decimal))
+            Dim fbColumn As DataColumn = New DataColumn("FB", GetType(System.Decimal))
+            Dim wrColumn As DataColumn = New DataColumn("WR", GetType(System.Decimal))
+            Dim teColumn As DataColumn = New DataColumn("TE", GetType(System.Decimal))
+            Dim otColumn As DataColumn = New DataColumn("OT", GetType(System.Decimal))
+            Dim ogColumn As DataColumn = New DataColumn("OG", GetType(System.Decimal))
+            Dim ocColumn As DataColumn = New DataColumn("OC", GetType(System.Decimal))
+            Dim ntColumn As DataColumn = New DataColumn("NT", GetType(System.Decimal))
+            Dim dtColumn As DataColumn = New DataColumn("DT", GetType(System.Decimal))
+            Dim deColumn As DataColumn = New DataColumn("DE", GetType(System.Decimal))
+            Dim mlbColumn As DataColumn = New DataColumn("MLB", GetType(System.Decimal))
+            Dim olbColumn As DataColumn = New DataColumn("OLB", GetType(System.Decimal))
+            Dim cbColumn As DataColumn = New DataColumn("CB", GetType(System.Decimal))
+            Dim ssColumn As DataColumn = New DataColumn("SS", GetType(System.Decimal))
+            Dim fsColumn As DataColumn = New DataColumn("FS", GetType(System.Decimal))
+            Dim kColumn As DataColumn = New DataColumn("K", GetType(System.Decimal))
+            Dim pColumn As DataColumn = New DataColumn("P", GetType(System.Decimal))
+            Dim gColumn As DataColumn = New DataColumn("G", GetType(System.Decimal))
+            Dim krColumn As DataColumn = New DataColumn("KR", GetType(System.Decimal))
 
             ' The order of this array sets the grid column order. The combo inserts below and the
             ' restored widths both depend on that order.
-            dt.Columns.AddRange(New DataColumn() {c01, c0, c02, c03, c04, c1, c2, c3, c4, c5, c6, c7, c8, c9, c10, c11, c12, c13, c14, c15, c16, c17, c18, c19, c20})
+            dt.Columns.AddRange(New DataColumn() {idColumn, nameColumn, natposColumn, planposhColumn, planmodehColumn, qbColumn, rbColumn, fbColumn, wrColumn, teColumn, otColumn, ogColumn, ocColumn, ntColumn, dtColumn, deColumn, mlbColumn, olbColumn, cbColumn, ssColumn, fsColumn, kColumn, pColumn, gColumn, krColumn})
             Dim nr As DataRow
 
             dset.Tables.Add(dt)
@@ -249,9 +249,9 @@ Partial Public Class Form1
             ' OleDb parameters bind by position, not by name. This value fills the single ? in the
             ' storedate filter.
             poscmd.Parameters.AddWithValue("?", lastroster)
-            posckd = poscmd.ExecuteReader(Data.CommandBehavior.Default)
-            If posckd.HasRows Then
-                While posckd.Read
+            rosterreader = poscmd.ExecuteReader(Data.CommandBehavior.Default)
+            If rosterreader.HasRows Then
+                While rosterreader.Read
 
                     'calc positions
                     Dim vpos As Integer
@@ -270,38 +270,38 @@ Partial Public Class Form1
                     Dim vagi As Integer
                     Dim vsta As Integer
                     Dim vtc As Integer
-                    Dim vmorale As Integer
+                    Dim vexp As Integer
 
                     Dim printskillpos As String = ""
 
                     nr = dt.NewRow
                     ' The ID column is Int32, so this text is converted when it is stored. If it
                     ' is not numeric, the row fails and the load stops.
-                    nr("ID") = posckd("giid").ToString
-                    nr("Name") = posckd("name").ToString
+                    nr("ID") = rosterreader("giid").ToString
+                    nr("Name") = rosterreader("name").ToString
 
-                    nr("natPos") = posckd("natpos").ToString
-                    printskillpos = posckd("natpos").ToString
-                    nr("planPosh") = posckd("planPosb").ToString
-                    nr("planModeh") = posckd("planMode").ToString
+                    nr("natPos") = rosterreader("natpos").ToString
+                    printskillpos = rosterreader("natpos").ToString
+                    nr("planPosh") = rosterreader("planPosb").ToString
+                    nr("planModeh") = rosterreader("planMode").ToString
 
-                    vpos = CInt(posckd("sk_POS").ToString)
-                    vvis = CInt(posckd("sk_VIS").ToString)
-                    vint = CInt(posckd("sk_INT").ToString)
-                    vfoo = CInt(posckd("sk_FOO").ToString)
-                    vcar = CInt(posckd("sk_CAR").ToString)
-                    vtac = CInt(posckd("sk_TAC").ToString)
-                    vblo = CInt(posckd("sk_BLO").ToString)
-                    vpas = CInt(posckd("sk_PAS").ToString)
-                    vcat = CInt(posckd("sk_CAT").ToString)
-                    vkic = CInt(posckd("sk_KIC").ToString)
-                    vpun = CInt(posckd("sk_PUN").ToString)
-                    vspe = CInt(posckd("sk_SPE").ToString)
-                    vstr = CInt(posckd("sk_STR").ToString)
-                    vagi = CInt(posckd("sk_AGI").ToString)
-                    vsta = CInt(posckd("sk_STA").ToString)
-                    vtc = CInt(posckd("sk_TC").ToString)
-                    vmorale = CInt(posckd("sk_EXP").ToString)
+                    vpos = CInt(rosterreader("sk_POS").ToString)
+                    vvis = CInt(rosterreader("sk_VIS").ToString)
+                    vint = CInt(rosterreader("sk_INT").ToString)
+                    vfoo = CInt(rosterreader("sk_FOO").ToString)
+                    vcar = CInt(rosterreader("sk_CAR").ToString)
+                    vtac = CInt(rosterreader("sk_TAC").ToString)
+                    vblo = CInt(rosterreader("sk_BLO").ToString)
+                    vpas = CInt(rosterreader("sk_PAS").ToString)
+                    vcat = CInt(rosterreader("sk_CAT").ToString)
+                    vkic = CInt(rosterreader("sk_KIC").ToString)
+                    vpun = CInt(rosterreader("sk_PUN").ToString)
+                    vspe = CInt(rosterreader("sk_SPE").ToString)
+                    vstr = CInt(rosterreader("sk_STR").ToString)
+                    vagi = CInt(rosterreader("sk_AGI").ToString)
+                    vsta = CInt(rosterreader("sk_STA").ToString)
+                    vtc = CInt(rosterreader("sk_TC").ToString)
+                    vexp = CInt(rosterreader("sk_EXP").ToString)
 
                     Dim posimweightarray As Integer = 0
                     Dim sprintout As String = ""
@@ -310,7 +310,7 @@ Partial Public Class Form1
                     'load position array for QB
                     posimweightarray = weightcalc.checkposarray(weights, "QB")
                     If posimweightarray >= 0 Then
-                        nr("QB") = weightcalc.calcposition(sprintout, "Quarterback", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        nr("QB") = weightcalc.calcposition(sprintout, "Quarterback", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
                         If printme Then status("calculated skill for QB:" & sprintout)
                     Else
                         nr("QB") = "0"
@@ -319,7 +319,7 @@ Partial Public Class Form1
                     'load position for RB
                     posimweightarray = weightcalc.checkposarray(weights, "RB")
                     If posimweightarray >= 0 Then
-                        nr("RB") = weightcalc.calcposition(sprintout, "Runningback", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        nr("RB") = weightcalc.calcposition(sprintout, "Runningback", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
                         If printme Then status("calculated skill for RB:" & sprintout)
                     Else
                         nr("RB") = "0"
@@ -328,7 +328,7 @@ Partial Public Class Form1
                     'load position for fb
                     posimweightarray = weightcalc.checkposarray(weights, "FB")
                     If posimweightarray >= 0 Then
-                        nr("FB") = weightcalc.calcposition(sprintout, "Fullback", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        nr("FB") = weightcalc.calcposition(sprintout, "Fullback", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
                         If printme Then status("calculated skill for RB:" & sprintout)
                     Else
                         nr("FB") = "0"
@@ -337,7 +337,7 @@ Partial Public Class Form1
                     'load position for wr
                     posimweightarray = weightcalc.checkposarray(weights, "WR")
                     If posimweightarray >= 0 Then
-                        nr("WR") = weightcalc.calcposition(sprintout, "Wide Receiver", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        nr("WR") = weightcalc.calcposition(sprintout, "Wide Receiver", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
                         If printme Then status("calculated skill for WR:" & sprintout)
                     Else
                         nr("WR") = "0"
@@ -346,7 +346,7 @@ Partial Public Class Form1
                     'load position for te
                     posimweightarray = weightcalc.checkposarray(weights, "TE")
                     If posimweightarray >= 0 Then
-                        nr("TE") = weightcalc.calcposition(sprintout, "Tight End", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        nr("TE") = weightcalc.calcposition(sprintout, "Tight End", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
                         If printme Then status("calculated skill for TE:" & sprintout)
                     Else
                         nr("TE") = "0"
@@ -355,7 +355,7 @@ Partial Public Class Form1
                     'load position for ot
                     posimweightarray = weightcalc.checkposarray(weights, "OT")
                     If posimweightarray >= 0 Then
-                        nr("OT") = weightcalc.calcposition(sprintout, "Offensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        nr("OT") = weightcalc.calcposition(sprintout, "Offensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
                         If printme Then status("calculated skill for OL:" & sprintout)
                     Else
                         nr("OT") = "0"
@@ -364,7 +364,7 @@ Partial Public Class Form1
                     'load position for og
                     posimweightarray = weightcalc.checkposarray(weights, "OG")
                     If posimweightarray >= 0 Then
-                        nr("OG") = weightcalc.calcposition(sprintout, "Offensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        nr("OG") = weightcalc.calcposition(sprintout, "Offensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
                         If printme Then status("calculated skill for OL:" & sprintout)
                     Else
                         nr("OG") = "0"
@@ -373,7 +373,7 @@ Partial Public Class Form1
                     'load position for oc
                     posimweightarray = weightcalc.checkposarray(weights, "OC")
                     If posimweightarray >= 0 Then
-                        nr("OC") = weightcalc.calcposition(sprintout, "Offensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        nr("OC") = weightcalc.calcposition(sprintout, "Offensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
                         If printme Then status("calculated skill for OL:" & sprintout)
                     Else
                         nr("OC") = "0"
@@ -382,7 +382,7 @@ Partial Public Class Form1
                     'load position for nt
                     posimweightarray = weightcalc.checkposarray(weights, "NT")
                     If posimweightarray >= 0 Then
-                        nr("NT") = weightcalc.calcposition(sprintout, "Defensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        nr("NT") = weightcalc.calcposition(sprintout, "Defensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
                         If printme Then status("calculated skill for DL:" & sprintout)
                     Else
                         nr("NT") = "0"
@@ -392,7 +392,7 @@ Partial Public Class Form1
                     'load position for dt
                     posimweightarray = weightcalc.checkposarray(weights, "DT")
                     If posimweightarray >= 0 Then
-                        nr("DT") = weightcalc.calcposition(sprintout, "Defensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        nr("DT") = weightcalc.calcposition(sprintout, "Defensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
                         If printme Then status("calculated skill for DL:" & sprintout)
                     Else
                         nr("DT") = "0"
@@ -401,7 +401,7 @@ Partial Public Class Form1
                     'load position for de
                     posimweightarray = weightcalc.checkposarray(weights, "DE")
                     If posimweightarray >= 0 Then
-                        nr("DE") = weightcalc.calcposition(sprintout, "Defensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        nr("DE") = weightcalc.calcposition(sprintout, "Defensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
                         If printme Then status("calculated skill for DL:" & sprintout)
                     Else
                         nr("DE") = "0"
@@ -410,7 +410,7 @@ Partial Public Class Form1
                     'load position for mlb
                     posimweightarray = weightcalc.checkposarray(weights, "MLB")
                     If posimweightarray >= 0 Then
-                        nr("MLB") = weightcalc.calcposition(sprintout, "Linebacker", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        nr("MLB") = weightcalc.calcposition(sprintout, "Linebacker", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
                         If printme Then status("calculated skill for LB:" & sprintout)
                     Else
                         nr("MLB") = "0"
@@ -419,7 +419,7 @@ Partial Public Class Form1
                     'load position for olb
                     posimweightarray = weightcalc.checkposarray(weights, "OLB")
                     If posimweightarray >= 0 Then
-                        nr("OLB") = weightcalc.calcposition(sprintout, "Linebacker", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        nr("OLB") = weightcalc.calcposition(sprintout, "Linebacker", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
                         If printme Then status("calculated skill for LB:" & sprintout)
                     Else
                         nr("OLB") = "0"
@@ -428,7 +428,7 @@ Partial Public Class Form1
                     'load position for cb
                     posimweightarray = weightcalc.checkposarray(weights, "CB")
                     If posimweightarray >= 0 Then
-                        nr("CB") = weightcalc.calcposition(sprintout, "Cornerback", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        nr("CB") = weightcalc.calcposition(sprintout, "Cornerback", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
                         If printme Then status("calculated skill for CB:" & sprintout)
                     Else
                         nr("CB") = "0"
@@ -438,7 +438,7 @@ Partial Public Class Form1
                     'load position for ss
                     posimweightarray = weightcalc.checkposarray(weights, "SS")
                     If posimweightarray >= 0 Then
-                        nr("SS") = weightcalc.calcposition(sprintout, "Safety", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        nr("SS") = weightcalc.calcposition(sprintout, "Safety", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
                         If printme Then status("calculated skill for SF:" & sprintout)
                     Else
                         nr("SS") = "0"
@@ -447,7 +447,7 @@ Partial Public Class Form1
                     'load position for fs
                     posimweightarray = weightcalc.checkposarray(weights, "FS")
                     If posimweightarray >= 0 Then
-                        nr("FS") = weightcalc.calcposition(sprintout, "Safety", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        nr("FS") = weightcalc.calcposition(sprintout, "Safety", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
                         If printme Then status("calculated skill for SF:" & sprintout)
                     Else
                         nr("FS") = "0"
@@ -456,7 +456,7 @@ Partial Public Class Form1
                     'load position for k
                     posimweightarray = weightcalc.checkposarray(weights, "K")
                     If posimweightarray >= 0 Then
-                        nr("K") = weightcalc.calcposition(sprintout, "Kicker", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        nr("K") = weightcalc.calcposition(sprintout, "Kicker", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
                         If printme Then status("calculated skill for K:" & sprintout)
                     Else
                         nr("K") = "0"
@@ -465,7 +465,7 @@ Partial Public Class Form1
                     'load position for p
                     posimweightarray = weightcalc.checkposarray(weights, "P")
                     If posimweightarray >= 0 Then
-                        nr("P") = weightcalc.calcposition(sprintout, "Punter", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        nr("P") = weightcalc.calcposition(sprintout, "Punter", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
                         If printme Then status("calculated skill for K:" & sprintout)
                     Else
                         nr("P") = "0"
@@ -474,7 +474,7 @@ Partial Public Class Form1
                     'load position for G
                     posimweightarray = weightcalc.checkposarray(weights, "G")
                     If posimweightarray >= 0 Then
-                        nr("G") = weightcalc.calcposition(sprintout, "Gunner", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        nr("G") = weightcalc.calcposition(sprintout, "Gunner", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
                         If printme Then status("calculated skill for G:" & sprintout)
                     Else
                         nr("G") = "0"
@@ -484,7 +484,7 @@ Partial Public Class Form1
                     'load position for KR
                     posimweightarray = weightcalc.checkposarray(weights, "KR")
                     If posimweightarray >= 0 Then
-                        nr("KR") = weightcalc.calcposition(sprintout, "Kick Returner", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vmorale).ToString
+                        nr("KR") = weightcalc.calcposition(sprintout, "Kick Returner", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
                         If printme Then status("calculated skill for KR:" & sprintout)
                     Else
                         nr("KR") = "0"
@@ -498,10 +498,10 @@ Partial Public Class Form1
                 End While
             End If
 
-            posckd.Close()
-            posckd = Nothing
+            rosterreader.Close()
+            rosterreader = Nothing
 
-            Dim defcollenight As Integer = 30
+            Dim colwidth As Integer = 30
             ' This stays False while columns are rebuilt and widths are set, and becomes True only
             ' at the end of a successful load. A failure in between leaves it False, because the
             ' Catch never resets it.
@@ -513,33 +513,33 @@ Partial Public Class Form1
 
             ' This combo has no DataPropertyName, so its cells are not bound to the table and
             ' start empty. The stored plan is carried in the hidden planPosh column.
-            Dim chk As New DataGridViewComboBoxColumn
-            chk.HeaderText = ("planPos")
-            chk.Name = "planPos"
-            chk.Items.Add("---")
-            chk.Items.Add("Quarterback")
-            chk.Items.Add("Runningback")
-            chk.Items.Add("Fullback")
-            chk.Items.Add("Tight End")
-            chk.Items.Add("Wide Receiver")
-            chk.Items.Add("Off. Center")
-            chk.Items.Add("Off. Guard")
-            chk.Items.Add("Off. Tackle")
-            chk.Items.Add("Nose Tackle")
-            chk.Items.Add("Def. Tackle")
-            chk.Items.Add("Def. End")
-            chk.Items.Add("Cornerback")
-            chk.Items.Add("Mid. Linebacker")
-            chk.Items.Add("Out. Linebacker")
-            chk.Items.Add("Strong Safety")
-            chk.Items.Add("Free Safety")
-            chk.Items.Add("Kicker")
-            chk.Items.Add("Punter")
-            chk.Items.Add("Gunner")
-            chk.Items.Add("Kick Returner")
+            Dim planposcel As New DataGridViewComboBoxColumn
+            planposcel.HeaderText = ("planPos")
+            planposcel.Name = "planPos"
+            planposcel.Items.Add("---")
+            planposcel.Items.Add("Quarterback")
+            planposcel.Items.Add("Runningback")
+            planposcel.Items.Add("Fullback")
+            planposcel.Items.Add("Tight End")
+            planposcel.Items.Add("Wide Receiver")
+            planposcel.Items.Add("Off. Center")
+            planposcel.Items.Add("Off. Guard")
+            planposcel.Items.Add("Off. Tackle")
+            planposcel.Items.Add("Nose Tackle")
+            planposcel.Items.Add("Def. Tackle")
+            planposcel.Items.Add("Def. End")
+            planposcel.Items.Add("Cornerback")
+            planposcel.Items.Add("Mid. Linebacker")
+            planposcel.Items.Add("Out. Linebacker")
+            planposcel.Items.Add("Strong Safety")
+            planposcel.Items.Add("Free Safety")
+            planposcel.Items.Add("Kicker")
+            planposcel.Items.Add("Punter")
+            planposcel.Items.Add("Gunner")
+            planposcel.Items.Add("Kick Returner")
 
 
-            chk.Resizable = DataGridViewTriState.[True]
+            planposcel.Resizable = DataGridViewTriState.[True]
             Try
                 ' When the column is absent, as on the first load, the lookup gives Nothing and
                 ' .Index throws. The empty Catch makes that case a no-op. On a reload, this
@@ -551,21 +551,21 @@ Partial Public Class Form1
             End Try
             ' The combo goes directly after natPos, which puts it before the planPosh and
             ' planModeh columns.
-            wpos.Columns.Insert(wpos.Columns("natPos").Index + 1, chk)
+            wpos.Columns.Insert(wpos.Columns("natPos").Index + 1, planposcel)
 
-            Dim chk2 As New DataGridViewComboBoxColumn()
-            chk2.HeaderText = ("planMode")
-            chk2.Name = "planMode"
-            chk2.Items.Add("---")
-            chk2.Items.Add("Starter")
-            chk2.Items.Add("Backup")
-            chk2.Items.Add("Sell him")
-            chk2.Items.Add("Fire him")
-            chk2.Items.Add("Project")
-            chk2.Items.Add("only League/Cup")
-            chk2.Items.Add("only Friendly")
+            Dim planmodecel As New DataGridViewComboBoxColumn()
+            planmodecel.HeaderText = ("planMode")
+            planmodecel.Name = "planMode"
+            planmodecel.Items.Add("---")
+            planmodecel.Items.Add("Starter")
+            planmodecel.Items.Add("Backup")
+            planmodecel.Items.Add("Sell him")
+            planmodecel.Items.Add("Fire him")
+            planmodecel.Items.Add("Project")
+            planmodecel.Items.Add("only League/Cup")
+            planmodecel.Items.Add("only Friendly")
 
-            chk2.Resizable = DataGridViewTriState.[True]
+            planmodecel.Resizable = DataGridViewTriState.[True]
             Try
                 If wpos.Columns("planMode").Index > -1 Then
                     wpos.Columns.Remove("planMode")
@@ -574,22 +574,22 @@ Partial Public Class Form1
             End Try
             ' Inserting at QB's index puts planMode right before the first rating column. This
             ' runs after planPos has been inserted, so QB's index already counts it.
-            wpos.Columns.Insert(wpos.Columns("QB").Index, chk2)
+            wpos.Columns.Insert(wpos.Columns("QB").Index, planmodecel)
 
             ' Saved widths are applied by column position, not by name. They line up only while
             ' the grid keeps the order built here: ID, Name, natPos, planPos, planPosh, planModeh,
             ' planMode, then the 20 positions. Extra saved entries are ignored. A missing entry
             ' throws for that column alone, which is reported and skipped.
-            Dim dummywidth As Integer() = readgridwidth("wpos")
+            Dim gridwidth As Integer() = readgridwidth("wpos")
             ' A result with one entry or none counts as "nothing saved", and the default widths
             ' below are used.
-            If dummywidth.Length > 1 Then
+            If gridwidth.Length > 1 Then
                 'restore column width
                 Try
                     Dim v As Integer = 0
                     For v = 0 To wpos.ColumnCount - 1
                         Try
-                            wpos.Columns(v).Width = dummywidth(v)
+                            wpos.Columns(v).Width = gridwidth(v)
                         Catch ex As Exception
                             Call status("wpos inner catch" & ex.Message)
                         End Try
@@ -603,26 +603,26 @@ Partial Public Class Form1
                 wpos.Columns("Name").Width = 120
                 wpos.Columns("natPos").Width = 100
 
-                wpos.Columns("QB").Width = defcollenight
-                wpos.Columns("RB").Width = defcollenight
-                wpos.Columns("FB").Width = defcollenight
-                wpos.Columns("WR").Width = defcollenight
-                wpos.Columns("TE").Width = defcollenight
-                wpos.Columns("OT").Width = defcollenight
-                wpos.Columns("OG").Width = defcollenight
-                wpos.Columns("OC").Width = defcollenight
-                wpos.Columns("NT").Width = defcollenight
-                wpos.Columns("DT").Width = defcollenight
-                wpos.Columns("DE").Width = defcollenight
-                wpos.Columns("MLB").Width = defcollenight
-                wpos.Columns("OLB").Width = defcollenight
-                wpos.Columns("CB").Width = defcollenight
-                wpos.Columns("SS").Width = defcollenight
-                wpos.Columns("FS").Width = defcollenight
-                wpos.Columns("K").Width = defcollenight
-                wpos.Columns("P").Width = defcollenight
-                wpos.Columns("G").Width = defcollenight
-                wpos.Columns("KR").Width = defcollenight
+                wpos.Columns("QB").Width = colwidth
+                wpos.Columns("RB").Width = colwidth
+                wpos.Columns("FB").Width = colwidth
+                wpos.Columns("WR").Width = colwidth
+                wpos.Columns("TE").Width = colwidth
+                wpos.Columns("OT").Width = colwidth
+                wpos.Columns("OG").Width = colwidth
+                wpos.Columns("OC").Width = colwidth
+                wpos.Columns("NT").Width = colwidth
+                wpos.Columns("DT").Width = colwidth
+                wpos.Columns("DE").Width = colwidth
+                wpos.Columns("MLB").Width = colwidth
+                wpos.Columns("OLB").Width = colwidth
+                wpos.Columns("CB").Width = colwidth
+                wpos.Columns("SS").Width = colwidth
+                wpos.Columns("FS").Width = colwidth
+                wpos.Columns("K").Width = colwidth
+                wpos.Columns("P").Width = colwidth
+                wpos.Columns("G").Width = colwidth
+                wpos.Columns("KR").Width = colwidth
 
             End If
 
@@ -653,7 +653,7 @@ Partial Public Class Form1
         Catch ex As Exception
             If weightfromDB IsNot Nothing Then weightfromDB.Close()
             If highestfromDB IsNot Nothing Then highestfromDB.Close()
-            If posckd IsNot Nothing Then posckd.Close()
+            If rosterreader IsNot Nothing Then rosterreader.Close()
             Call status("loadweightedpositions failed with " & ex.Message)
         End Try
         ' This runs after both success and failure. It does not run on the early exit for an empty

@@ -94,15 +94,15 @@ Public Class MIVETIAParser
             ' InStr is 1-based and returns 0 when "body" is absent. Substring then starts just
             ' after the "b", e.g. at "ody>" for "<body>", or at the start when there is no match.
             Dim tmp_bodyst As Integer = InStr(1, thehtml, "body")
-            Dim stringformessageboard As String
+            Dim body As String
 
             'reducing thehtml to body section only
-            stringformessageboard = thehtml.Substring(tmp_bodyst, thehtml.Length - tmp_bodyst)
-            stringformessageboard = stringformessageboard.Replace(Environment.NewLine, "")
-            stringformessageboard = stringformessageboard.Replace(vbTab, "")
+            body = thehtml.Substring(tmp_bodyst, thehtml.Length - tmp_bodyst)
+            body = body.Replace(Environment.NewLine, "")
+            body = body.Replace(vbTab, "")
             ' The session counts as signed in only when the page carries the "loggedin=true"
             ' marker.
-            If InStr(1, stringformessageboard, "loggedin=true") Then
+            If InStr(1, body, "loggedin=true") Then
                 localreturn = True
                 bool_loginstate = True
             Else
@@ -317,16 +317,16 @@ Public Class MIVETIAParser
             Dim tmp_responseR As StreamReader = New StreamReader(tmp_stream, System.Text.Encoding.UTF8)
             Dim thehtml As String = tmp_responseR.ReadToEnd
             Dim tmp_bodyst As Integer = InStr(1, thehtml, "body")
-            Dim stringformessageboard As String
+            Dim body As String
 
             'reducing thehtml to body section only
-            stringformessageboard = thehtml.Substring(tmp_bodyst, thehtml.Length - tmp_bodyst)
-            stringformessageboard = stringformessageboard.Replace(Environment.NewLine, "")
-            stringformessageboard = stringformessageboard.Replace(vbTab, "")
+            body = thehtml.Substring(tmp_bodyst, thehtml.Length - tmp_bodyst)
+            body = body.Replace(Environment.NewLine, "")
+            body = body.Replace(vbTab, "")
 
             If checklogin() Then
                 bool_loginstate = True
-                localreturn = get_staff_from_html(stringformessageboard)
+                localreturn = get_staff_from_html(body)
             Else
                 bool_loginstate = False
                 localreturn = New GI_staff
@@ -349,19 +349,19 @@ Public Class MIVETIAParser
             Dim tmp_responseR As StreamReader = New StreamReader(tmp_stream, System.Text.Encoding.UTF8)
             Dim thehtml As String = tmp_responseR.ReadToEnd
             Dim tmp_bodyst As Integer = InStr(1, thehtml, "body")
-            Dim stringformessageboard As String
+            Dim body As String
 
             'reducing thehtml to body section only
-            stringformessageboard = thehtml.Substring(tmp_bodyst, thehtml.Length - tmp_bodyst)
-            stringformessageboard = stringformessageboard.Replace(Environment.NewLine, "")
-            stringformessageboard = stringformessageboard.Replace(vbTab, "")
+            body = thehtml.Substring(tmp_bodyst, thehtml.Length - tmp_bodyst)
+            body = body.Replace(Environment.NewLine, "")
+            body = body.Replace(vbTab, "")
             If checklogin() Then
                 bool_loginstate = True
                 ' A body shorter than four characters throws here; the exception is recorded and
                 ' the stadium returns with downloadsuccess unset.
-                If stringformessageboard.Substring(0, 4) = "ERR:" Then
-                    MsgBox(stringformessageboard)
-                    err_description = stringformessageboard
+                If body.Substring(0, 4) = "ERR:" Then
+                    MsgBox(body)
+                    err_description = body
                     bool_loginstate = False
                     thestadium.downloadsuccess = False
                     response.Close()
@@ -390,16 +390,16 @@ Public Class MIVETIAParser
             Dim tmp_responseR As StreamReader = New StreamReader(tmp_stream, System.Text.Encoding.UTF8)
             Dim thehtml As String = tmp_responseR.ReadToEnd
             Dim tmp_bodyst As Integer = InStr(1, thehtml, "body")
-            Dim stringformessageboard As String
+            Dim body As String
 
             'reducing thehtml to body section only
-            stringformessageboard = thehtml.Substring(tmp_bodyst, thehtml.Length - tmp_bodyst)
-            stringformessageboard = stringformessageboard.Replace(Environment.NewLine, "")
-            stringformessageboard = stringformessageboard.Replace(vbTab, "")
+            body = thehtml.Substring(tmp_bodyst, thehtml.Length - tmp_bodyst)
+            body = body.Replace(Environment.NewLine, "")
+            body = body.Replace(vbTab, "")
 
             If checklogin() Then
                 bool_loginstate = True
-                get_facilities(stringformessageboard, thestadium)
+                get_facilities(body, thestadium)
             Else
                 bool_loginstate = False
             End If
