@@ -397,7 +397,7 @@ Partial Public Class Form1
     ''' Wired to SelectedIndexChanged, so only picking an entry reloads; the training combo reacts
     ''' to TextChanged instead.
     ''' </summary>
-    Private Sub cmb_storedate_TextChanged(sender As Object, e As EventArgs) Handles cmb_storedate.SelectedIndexChanged
+    Private Sub cmb_storedate_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmb_storedate.SelectedIndexChanged
         If refreshstop = True Then Return
         ' "actual roster" selects the live roster, loaded with no snapshot date and no comparison
         ' date.

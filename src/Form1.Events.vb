@@ -331,7 +331,7 @@ Partial Public Class Form1
         loadweightedpositions()
     End Sub
 
-    Private Sub radio_asstars_Clicked(sender As Object, e As EventArgs) Handles radio_asstars.Click
+    Private Sub radio_asstars_Click(sender As Object, e As EventArgs) Handles radio_asstars.Click
         loadweightedpositions()
     End Sub
 
@@ -596,7 +596,7 @@ Partial Public Class Form1
         storecolor(colordlg.Color, tools.styletypes.font_canpopup)
     End Sub
 
-    Private Sub cmb_comparedate_TextChanged(sender As Object, e As EventArgs) Handles cmb_comparedate.SelectedIndexChanged
+    Private Sub cmb_comparedate_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmb_comparedate.SelectedIndexChanged
         If refreshstop = False Then
             If cmb_storedate.Text = "actual roster" Then
                 loadroster("", "")
@@ -606,7 +606,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub cmb_comparedate_tr_TextChanged(sender As Object, e As EventArgs) Handles cmb_comparedate_tr.SelectedIndexChanged
+    Private Sub cmb_comparedate_tr_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmb_comparedate_tr.SelectedIndexChanged
         If refreshstop = False Then
             If cmb_storedate_tr.Text = "actual roster" Then
                 loadroster_tr("", "")

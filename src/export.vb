@@ -15,7 +15,7 @@ Public Class export
     ''' mode-specific controls.
     ''' </summary>
     Public modus As exportmode
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btn_select.Click
+    Private Sub btn_select_Click(sender As Object, e As EventArgs) Handles btn_select.Click
         Try
             If modus = exportmode.roster Or modus = exportmode.weights Then
                 filedialog.InitialDirectory = System.Windows.Forms.Application.StartupPath
