@@ -271,8 +271,7 @@ Public Class DS
 
             If Len(sqlstring) > 0 Then
                 Dim oCMD As OleDb.OleDbCommand = New OleDb.OleDbCommand(sqlstring, dbconnection)
-                ' The count passes through a string and back to Int32 by implicit conversion.
-                anz = oCMD.ExecuteNonQuery.ToString
+                anz = oCMD.ExecuteNonQuery
                 Return anz
 
             End If

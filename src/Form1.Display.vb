@@ -4,7 +4,6 @@ Imports System.ComponentModel
 Imports System.Security.Cryptography.X509Certificates
 Imports System.Globalization.CultureInfo
 Imports System.Drawing.Drawing2D
-Imports JalteNor.tools.NumberToWords
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
@@ -175,7 +174,6 @@ Partial Public Class Form1
 
 
                     calctrainingprogress(i, fita, tactica, kickinga, offensea, defensea)
-                    Dim fit As Integer = offensea
 
                     player.id = CType(roster_tr.Rows(i).Cells("ID").FormattedValue.ToString, Double)
                     Dim playerposition = roster_tr.Rows(i).Cells("natPos").FormattedValue.ToString
@@ -423,7 +421,6 @@ Partial Public Class Form1
     ''' which ones are editable.
     ''' </summary>
     Private Sub roster_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles roster.CellBeginEdit
-        Dim row As Integer = e.RowIndex
         Dim col As Integer = e.ColumnIndex
 
         Select Case col
@@ -437,7 +434,6 @@ Partial Public Class Form1
     ''' which ones are editable.
     ''' </summary>
     Private Sub roster_tr_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles roster_tr.CellBeginEdit
-        Dim row As Integer = e.RowIndex
         Dim col As Integer = e.ColumnIndex
 
         Select Case col

@@ -14,10 +14,9 @@ Partial Public Class Form1
             ' When the option is off nothing is changed here. Cells blanked on an earlier pass
             ' stay white.
             If chk_intelligentdisplay.Checked Then
-                Dim pp As New positionskills
                 ' The lookup runs before the "---" check, so it also runs for rows with no planned
                 ' position.
-                pp = get_displayfilter(t.Rows(row).Cells("planPos").value)
+                Dim pp As positionskills = get_displayfilter(t.Rows(row).Cells("planPos").value)
                 ' Rows planned as "---" are left exactly as they are, including any cells blanked
                 ' earlier.
                 If t.Rows(row).Cells("planPos").value = "---" Then Exit Sub

@@ -249,7 +249,6 @@ Partial Public Class Form1
         refreshstop = True
         roster.Visible = False
         roster_makecolor_presentroster()
-        Dim xdate As String = cmb_storedate.Text
         Dim compare_to As String = tools.storedate_todb(cmb_comparedate.Text)
         If compare_to.Length > 0 Then
             roster_makecolor(compare_to, database.get_remark(compare_to))
@@ -262,7 +261,6 @@ Partial Public Class Form1
         refreshstop = True
         roster_tr.Visible = False
         roster_makecolor_presentroster_tr()
-        Dim xdate As String = cmb_storedate_tr.Text
         Dim compare_to As String = tools.storedate_todb(cmb_comparedate_tr.Text)
         If compare_to.Length > 0 Then
             roster_makecolor_tr(compare_to, database.get_remark(compare_to))
@@ -272,7 +270,6 @@ Partial Public Class Form1
     End Sub
 
     Private Sub wpos_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles wpos.CellBeginEdit
-        Dim i_row As Integer = e.RowIndex
         Select Case e.ColumnIndex
             Case 3 'planning mode
             Case 6 'planning pos
@@ -537,14 +534,7 @@ Partial Public Class Form1
                             MsgBox(i_updater.checkerror())
                         Else
                             Application.DoEvents()
-                            Application.DoEvents()
-                            Dim i_process As New Process
-                            Application.DoEvents()
-                            Dim i_processinfo As New ProcessStartInfo(Application.StartupPath & "\updater.exe")
-                            Application.DoEvents()
-                            i_process.StartInfo = i_processinfo
-                            Application.DoEvents()
-                            i_process.Start()
+                            Process.Start(Application.StartupPath & "\updater.exe")
                             'now close
                             End
                         End If

@@ -174,8 +174,7 @@ Partial Public Class Form1
 
         If parser.loginstate Then
             status("parsing facilities...")
-            Dim facil As New MIVETIA_stadium
-            facil = parser.req_stadium
+            Dim facil As MIVETIA_stadium = parser.req_stadium
 
             If facil.downloadsuccess Then
                 db.sendsql("delete from stadium")
@@ -242,8 +241,8 @@ Partial Public Class Form1
                 cmd = cmd & double2dbstring(now_pl(d).sk_rating) & ","
                 cmd = cmd & double2dbstring(now_pl(d).sk_experience) & ","
                 cmd = cmd & double2dbstring(now_pl(d).sk_teamchemistry) & ","
-                cmd = cmd & double2dbstring(CDbl(now_pl(d).sk_teamwork.ToString)) & ","
-                cmd = cmd & double2dbstring(CDbl(now_pl(d).sk_morale.ToString)) & ","
+                cmd = cmd & double2dbstring(now_pl(d).sk_teamwork) & ","
+                cmd = cmd & double2dbstring(now_pl(d).sk_morale) & ","
                 cmd = cmd & "?,"
                 cmd = cmd & now_pl(d).injured_days_left.ToString & ","
                 If now_pl(d).will_retire Then

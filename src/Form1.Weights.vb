@@ -61,9 +61,7 @@ Partial Public Class Form1
     ''' cancelled before an editor opens.
     ''' </summary>
     Private Sub weight_CellBeginEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles weight.CellBeginEdit
-        Dim rownumb As Integer
         Dim cellnumb As Integer
-        rownumb = e.RowIndex
         cellnumb = e.ColumnIndex
 
         If cellnumb > 1 Then

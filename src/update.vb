@@ -15,17 +15,16 @@ Public Class update
     Public Function update_available(ByVal checkversion As String) As Boolean
         Dim myhttp As HttpWebResponse = Nothing
         Try
-            myhttp = CType(CType(System.Net.WebRequest.Create(Form1.webbase & "index.php?action=RZAMSversion"), HttpWebRequest).GetResponse, System.Net.HttpWebResponse)
+            myhttp = System.Net.WebRequest.Create(Form1.webbase & "index.php?action=RZAMSversion").GetResponse
             Dim rStream As IO.Stream = myhttp.GetResponseStream()
             Dim sr As StreamReader = New StreamReader(rStream, System.Text.Encoding.UTF8)
             Dim sHTML As String = sr.ReadToEnd
             Dim pos As Integer = InStr(1, sHTML, "version=")
             Dim result As Boolean = True
-            Dim myres As String = sHTML
             If pos > 0 Then  'string found
-                If (InStr(1, myres, "version=")) > 0 Then
-                    If InStr(1, myres, "version=" & checkversion) = 0 Then
-                        versionavailable = myres.Replace("version=", "")
+                If (InStr(1, sHTML, "version=")) > 0 Then
+                    If InStr(1, sHTML, "version=" & checkversion) = 0 Then
+                        versionavailable = sHTML.Replace("version=", "")
                         If InStr(1, versionavailable, vbLf) > 0 Then versionavailable = versionavailable.Substring(0, InStr(1, versionavailable, vbLf) - 1)
                         If InStr(1, versionavailable, vbCr) > 0 Then versionavailable = versionavailable.Substring(0, InStr(1, versionavailable, vbCr) - 1)
                         result = True

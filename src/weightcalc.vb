@@ -3,10 +3,9 @@ Module weightcalc
         checkposarray = -1
         Dim mytext As String = ""
         Try
-            Dim myskill As New positionskills
+            Dim myskill As positionskills
             Dim i As Integer = 0
             For i = 0 To myskills.Length - 1
-                mytext = ""
                 mytext = i.ToString
                 myskill = myskills(i)
                 mytext += " " & myskill.skillshort
@@ -27,7 +26,7 @@ Module weightcalc
         Dim result As Integer = 0
         Dim resultmax As Integer = 0
         Dim resultmaxmax As Integer = 0
-        Dim multfaktor As String = 1
+        Dim multfaktor As Integer = 1
         If ns.tpos > 0 Then result += ns.tpos * apos : resultmaxmax += ns.tpos * maxskills.tpos : resultmax += 1
         If ns.tvis > 0 Then result += ns.tvis * avis : resultmaxmax += ns.tvis * maxskills.tvis : resultmax += 1
         If ns.tint > 0 Then result += ns.tint * aint : resultmaxmax += ns.tint * maxskills.tint : resultmax += 1
