@@ -121,12 +121,12 @@ Public Class Chart
                     ' maxx under 5 gives 0.
                     Dim requiredscalex As Integer = Math.Round(maxx / 10)
 
-                    Dim tv As String = "https://chart.apis.google.com/chart?chs=500x300&cht=lc"
-                    Dim datva As String = "&chd=t1:" & values & "|" & label
+                    Dim address As String = "https://chart.apis.google.com/chart?chs=500x300&cht=lc"
+                    Dim chartdata As String = "&chd=t1:" & values & "|" & label
                     Dim titles As String = "&chxt=x,y&chdlp=b&chds=" & minx.ToString & "," & maxy.ToString & "&chtt=" & Uri.EscapeDataString(cmb_skill.Text & " for " & cmb_player.Text) & "&chts=000000,10"
                     Dim colours As String = "&chco=0000ff&chf=c,ls,90,FFFFFF,0.1,CCCCCC,0.1&chxr=0,0," & maxx.ToString & "," & requiredscalex.ToString & "|1,0," & maxy.ToString & "," & requiredscale.ToString
-                    tv = tv & datva & titles & colours
-                    pic.ImageLocation = tv
+                    address = address & chartdata & titles & colours
+                    pic.ImageLocation = address
                 Else
                     Form1.status("createchart:" & cmb_player.Text & "/" & cmb_skill.Text & " did not work")
                 End If

@@ -31,13 +31,13 @@ Partial Public Class Form1
             End Try
             ' If no radio button is checked, absolute is the default. That default gets the fixed
             ' scale below.
-            Dim dma As tools.displaymode = tools.displaymode.absolute
+            Dim dmode As tools.displaymode = tools.displaymode.absolute
             If radio_percentage_roster.Checked = True Then
-                dma = tools.displaymode.percentage_in_roster
+                dmode = tools.displaymode.percentage_in_roster
             ElseIf radio_percentage_absolute.Checked = True Then
-                dma = tools.displaymode.percentage_absolute
+                dmode = tools.displaymode.percentage_absolute
             ElseIf radio_asstars.Checked = True Then
-                dma = tools.displaymode.stars
+                dmode = tools.displaymode.stars
             End If
 
 
@@ -95,7 +95,7 @@ Partial Public Class Form1
 
             ' In roster mode, each skill is scaled against the highest value found in the roster
             ' table.
-            If dma = tools.displaymode.percentage_in_roster Then
+            If dmode = tools.displaymode.percentage_in_roster Then
 
                 ' An aggregate with no GROUP BY always returns exactly one row, so the loop below
                 ' runs once. If the roster table is empty, every max is NULL, the first CInt
@@ -153,7 +153,7 @@ Partial Public Class Form1
                 highestfromDB = Nothing
 
 
-            ElseIf dma = tools.displaymode.percentage_absolute Or dma = tools.displaymode.stars Then
+            ElseIf dmode = tools.displaymode.percentage_absolute Or dmode = tools.displaymode.stars Then
                 ' Percentage_absolute and stars share this fixed scale: 50 for every skill, but 20
                 ' for tc. This tc value is used as it is, with no doubling.
                 hishighests.tpos = 50
@@ -310,7 +310,7 @@ Partial Public Class Form1
                     'load position array for QB
                     posimweightarray = weightcalc.checkposarray(weights, "QB")
                     If posimweightarray >= 0 Then
-                        nr("QB") = weightcalc.calcposition(sprintout, "Quarterback", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
+                        nr("QB") = weightcalc.calcposition(sprintout, "Quarterback", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dmode, vexp).ToString
                         If printme Then status("calculated skill for QB:" & sprintout)
                     Else
                         nr("QB") = "0"
@@ -319,7 +319,7 @@ Partial Public Class Form1
                     'load position for RB
                     posimweightarray = weightcalc.checkposarray(weights, "RB")
                     If posimweightarray >= 0 Then
-                        nr("RB") = weightcalc.calcposition(sprintout, "Runningback", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
+                        nr("RB") = weightcalc.calcposition(sprintout, "Runningback", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dmode, vexp).ToString
                         If printme Then status("calculated skill for RB:" & sprintout)
                     Else
                         nr("RB") = "0"
@@ -328,7 +328,7 @@ Partial Public Class Form1
                     'load position for fb
                     posimweightarray = weightcalc.checkposarray(weights, "FB")
                     If posimweightarray >= 0 Then
-                        nr("FB") = weightcalc.calcposition(sprintout, "Fullback", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
+                        nr("FB") = weightcalc.calcposition(sprintout, "Fullback", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dmode, vexp).ToString
                         If printme Then status("calculated skill for RB:" & sprintout)
                     Else
                         nr("FB") = "0"
@@ -337,7 +337,7 @@ Partial Public Class Form1
                     'load position for wr
                     posimweightarray = weightcalc.checkposarray(weights, "WR")
                     If posimweightarray >= 0 Then
-                        nr("WR") = weightcalc.calcposition(sprintout, "Wide Receiver", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
+                        nr("WR") = weightcalc.calcposition(sprintout, "Wide Receiver", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dmode, vexp).ToString
                         If printme Then status("calculated skill for WR:" & sprintout)
                     Else
                         nr("WR") = "0"
@@ -346,7 +346,7 @@ Partial Public Class Form1
                     'load position for te
                     posimweightarray = weightcalc.checkposarray(weights, "TE")
                     If posimweightarray >= 0 Then
-                        nr("TE") = weightcalc.calcposition(sprintout, "Tight End", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
+                        nr("TE") = weightcalc.calcposition(sprintout, "Tight End", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dmode, vexp).ToString
                         If printme Then status("calculated skill for TE:" & sprintout)
                     Else
                         nr("TE") = "0"
@@ -355,7 +355,7 @@ Partial Public Class Form1
                     'load position for ot
                     posimweightarray = weightcalc.checkposarray(weights, "OT")
                     If posimweightarray >= 0 Then
-                        nr("OT") = weightcalc.calcposition(sprintout, "Offensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
+                        nr("OT") = weightcalc.calcposition(sprintout, "Offensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dmode, vexp).ToString
                         If printme Then status("calculated skill for OL:" & sprintout)
                     Else
                         nr("OT") = "0"
@@ -364,7 +364,7 @@ Partial Public Class Form1
                     'load position for og
                     posimweightarray = weightcalc.checkposarray(weights, "OG")
                     If posimweightarray >= 0 Then
-                        nr("OG") = weightcalc.calcposition(sprintout, "Offensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
+                        nr("OG") = weightcalc.calcposition(sprintout, "Offensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dmode, vexp).ToString
                         If printme Then status("calculated skill for OL:" & sprintout)
                     Else
                         nr("OG") = "0"
@@ -373,7 +373,7 @@ Partial Public Class Form1
                     'load position for oc
                     posimweightarray = weightcalc.checkposarray(weights, "OC")
                     If posimweightarray >= 0 Then
-                        nr("OC") = weightcalc.calcposition(sprintout, "Offensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
+                        nr("OC") = weightcalc.calcposition(sprintout, "Offensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dmode, vexp).ToString
                         If printme Then status("calculated skill for OL:" & sprintout)
                     Else
                         nr("OC") = "0"
@@ -382,7 +382,7 @@ Partial Public Class Form1
                     'load position for nt
                     posimweightarray = weightcalc.checkposarray(weights, "NT")
                     If posimweightarray >= 0 Then
-                        nr("NT") = weightcalc.calcposition(sprintout, "Defensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
+                        nr("NT") = weightcalc.calcposition(sprintout, "Defensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dmode, vexp).ToString
                         If printme Then status("calculated skill for DL:" & sprintout)
                     Else
                         nr("NT") = "0"
@@ -392,7 +392,7 @@ Partial Public Class Form1
                     'load position for dt
                     posimweightarray = weightcalc.checkposarray(weights, "DT")
                     If posimweightarray >= 0 Then
-                        nr("DT") = weightcalc.calcposition(sprintout, "Defensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
+                        nr("DT") = weightcalc.calcposition(sprintout, "Defensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dmode, vexp).ToString
                         If printme Then status("calculated skill for DL:" & sprintout)
                     Else
                         nr("DT") = "0"
@@ -401,7 +401,7 @@ Partial Public Class Form1
                     'load position for de
                     posimweightarray = weightcalc.checkposarray(weights, "DE")
                     If posimweightarray >= 0 Then
-                        nr("DE") = weightcalc.calcposition(sprintout, "Defensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
+                        nr("DE") = weightcalc.calcposition(sprintout, "Defensive Lineman", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dmode, vexp).ToString
                         If printme Then status("calculated skill for DL:" & sprintout)
                     Else
                         nr("DE") = "0"
@@ -410,7 +410,7 @@ Partial Public Class Form1
                     'load position for mlb
                     posimweightarray = weightcalc.checkposarray(weights, "MLB")
                     If posimweightarray >= 0 Then
-                        nr("MLB") = weightcalc.calcposition(sprintout, "Linebacker", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
+                        nr("MLB") = weightcalc.calcposition(sprintout, "Linebacker", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dmode, vexp).ToString
                         If printme Then status("calculated skill for LB:" & sprintout)
                     Else
                         nr("MLB") = "0"
@@ -419,7 +419,7 @@ Partial Public Class Form1
                     'load position for olb
                     posimweightarray = weightcalc.checkposarray(weights, "OLB")
                     If posimweightarray >= 0 Then
-                        nr("OLB") = weightcalc.calcposition(sprintout, "Linebacker", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
+                        nr("OLB") = weightcalc.calcposition(sprintout, "Linebacker", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dmode, vexp).ToString
                         If printme Then status("calculated skill for LB:" & sprintout)
                     Else
                         nr("OLB") = "0"
@@ -428,7 +428,7 @@ Partial Public Class Form1
                     'load position for cb
                     posimweightarray = weightcalc.checkposarray(weights, "CB")
                     If posimweightarray >= 0 Then
-                        nr("CB") = weightcalc.calcposition(sprintout, "Cornerback", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
+                        nr("CB") = weightcalc.calcposition(sprintout, "Cornerback", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dmode, vexp).ToString
                         If printme Then status("calculated skill for CB:" & sprintout)
                     Else
                         nr("CB") = "0"
@@ -438,7 +438,7 @@ Partial Public Class Form1
                     'load position for ss
                     posimweightarray = weightcalc.checkposarray(weights, "SS")
                     If posimweightarray >= 0 Then
-                        nr("SS") = weightcalc.calcposition(sprintout, "Safety", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
+                        nr("SS") = weightcalc.calcposition(sprintout, "Safety", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dmode, vexp).ToString
                         If printme Then status("calculated skill for SF:" & sprintout)
                     Else
                         nr("SS") = "0"
@@ -447,7 +447,7 @@ Partial Public Class Form1
                     'load position for fs
                     posimweightarray = weightcalc.checkposarray(weights, "FS")
                     If posimweightarray >= 0 Then
-                        nr("FS") = weightcalc.calcposition(sprintout, "Safety", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
+                        nr("FS") = weightcalc.calcposition(sprintout, "Safety", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dmode, vexp).ToString
                         If printme Then status("calculated skill for SF:" & sprintout)
                     Else
                         nr("FS") = "0"
@@ -456,7 +456,7 @@ Partial Public Class Form1
                     'load position for k
                     posimweightarray = weightcalc.checkposarray(weights, "K")
                     If posimweightarray >= 0 Then
-                        nr("K") = weightcalc.calcposition(sprintout, "Kicker", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
+                        nr("K") = weightcalc.calcposition(sprintout, "Kicker", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dmode, vexp).ToString
                         If printme Then status("calculated skill for K:" & sprintout)
                     Else
                         nr("K") = "0"
@@ -465,7 +465,7 @@ Partial Public Class Form1
                     'load position for p
                     posimweightarray = weightcalc.checkposarray(weights, "P")
                     If posimweightarray >= 0 Then
-                        nr("P") = weightcalc.calcposition(sprintout, "Punter", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
+                        nr("P") = weightcalc.calcposition(sprintout, "Punter", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dmode, vexp).ToString
                         If printme Then status("calculated skill for K:" & sprintout)
                     Else
                         nr("P") = "0"
@@ -474,7 +474,7 @@ Partial Public Class Form1
                     'load position for G
                     posimweightarray = weightcalc.checkposarray(weights, "G")
                     If posimweightarray >= 0 Then
-                        nr("G") = weightcalc.calcposition(sprintout, "Gunner", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
+                        nr("G") = weightcalc.calcposition(sprintout, "Gunner", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dmode, vexp).ToString
                         If printme Then status("calculated skill for G:" & sprintout)
                     Else
                         nr("G") = "0"
@@ -484,7 +484,7 @@ Partial Public Class Form1
                     'load position for KR
                     posimweightarray = weightcalc.checkposarray(weights, "KR")
                     If posimweightarray >= 0 Then
-                        nr("KR") = weightcalc.calcposition(sprintout, "Kick Returner", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dma, vexp).ToString
+                        nr("KR") = weightcalc.calcposition(sprintout, "Kick Returner", printskillpos, hishighests, weights(posimweightarray), vpos, vvis, vint, vfoo, vcar, vtac, vblo, vpas, vcat, vkic, vpun, vspe, vstr, vagi, vsta, vtc, dmode, vexp).ToString
                         If printme Then status("calculated skill for KR:" & sprintout)
                     Else
                         nr("KR") = "0"

@@ -132,20 +132,20 @@ Public Class export
             Dim o As New System.Text.StringBuilder
             If modus = exportmode.roster Then
                 'find newest refresh timestamp
-                Dim keeprtz As String = ""
-                ' Only the newest snapshot is exported. An empty result leaves keeprtz empty and
+                Dim neweststoredate As String = ""
+                ' Only the newest snapshot is exported. An empty result leaves neweststoredate empty and
                 ' aborts below.
                 Dim rsql As OleDb.OleDbCommand = New OleDb.OleDbCommand("select top 1 store_date from rosterrefresh order by store_date desc", Form1.db.dbconnection)
                 rsql.CommandTimeout = 20
                 Dim rsqlds As OleDb.OleDbDataReader = rsql.ExecuteReader(CommandBehavior.Default)
                 If rsqlds.HasRows Then
                     Do While (rsqlds.Read())
-                        keeprtz = rsqlds.Item("store_date").ToString()
+                        neweststoredate = rsqlds.Item("store_date").ToString()
                     Loop
                 End If
                 rsqlds.Close()
                 rsqlds = Nothing
-                If keeprtz.Length = 0 Then
+                If neweststoredate.Length = 0 Then
                     MsgBox("no roster to export, download first")
                     Exit Sub
                 End If
@@ -174,7 +174,7 @@ Public Class export
 
                 ' The date is put inline, so single quotes are doubled. Because of the left join,
                 ' players without a plannedPos row get an empty planPosb.
-                Dim rsqluc As OleDb.OleDbCommand = New OleDb.OleDbCommand("select *,b.planPos as planPosb from roster as a left join plannedPos as b on a.giid=b.pp_giid where storedate='" + keeprtz.Replace("'", "''") + "' order by natPos, name", Form1.db.dbconnection)
+                Dim rsqluc As OleDb.OleDbCommand = New OleDb.OleDbCommand("select *,b.planPos as planPosb from roster as a left join plannedPos as b on a.giid=b.pp_giid where storedate='" + neweststoredate.Replace("'", "''") + "' order by natPos, name", Form1.db.dbconnection)
                 rsqluc.CommandTimeout = 20
                 rsqldsuc = rsqluc.ExecuteReader(CommandBehavior.Default)
                 If rsqldsuc.HasRows Then
